@@ -322,9 +322,9 @@ Public Class frmExport
             End If
 
             ''appeding base address of data on leader length
-            strLeaderLen = Len(strLeader) + Len(strDirStructure)
-            ' The base address here is leader plus directory. Example: a 24-character leader with
-            ' two 12-character entries gives "00048".
+            strLeaderLen = Len(strLeader) + Len(strDirStructure) + 1
+            ' The base address is leader plus directory plus the field terminator that closes the
+            ' directory. Example: a 24-character leader with two 12-character entries gives "00049".
             If strLeaderLen < 10 Then
                 strLeaderLen = "0000" & strLeaderLen
             ElseIf strLeaderLen < 100 Then

@@ -2,7 +2,7 @@ Imports System.IO
 
 Partial Public Class importCCFtoMARC
   Inherits System.Windows.Forms.Form
-  Private RecId As Integer = 1
+  Private RecId As Integer = 0
   Dim dbcon As New Connection
   Dim reccounter As Long
   ' Counter for the number of records processed
@@ -231,6 +231,47 @@ Partial Public Class importCCFtoMARC
     btnImport.Enabled = True
     ' The count restarts so the status bar reports records from this file only.
     longRecordCounter = 1
+  End Sub
+  ''' <summary>
+  ''' Imports every record of the chosen file. Line breaks are dropped and the text is split at
+  ''' the record separator "##". A record that throws on the way is kept in BadRecord, and the
+  ''' user may save those records to a file, mend them and import them again.
+  ''' </summary>
+  Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport.Click
+    Dim strRecord As String
+    Dim BadCount As Integer = 0
+    If txtFileToImport.Text = "" Then
+      MessageBox.Show("Please,Select a File")
+      btnSelectFile.Focus()
+      Exit Sub
+    End If
+    BadRecord = ""
+    For Each strRecord In File.ReadAllText(txtFileToImport.Text).Replace(vbCr, "").Replace(vbLf, "").Split(New String() {"##"}, StringSplitOptions.RemoveEmptyEntries)
+      ' MARCMaker sets ChkBadBool only on its last line, so a throw before or inside it leaves
+      ' the record marked bad.
+      ChkBadBool = False
+      Try
+        ' The data part keeps the "#" that closes the directory, since CCFSplitter reads each
+        ' field at its stored start + 1.
+        strdirstruct = strRecord.Substring(0, strRecord.IndexOf("#"))
+        strdatastruct = strRecord.Substring(strRecord.IndexOf("#"))
+        CCFSplitter(strdirstruct, strdatastruct, "#")
+      Catch ex As Exception
+      End Try
+      If ChkBadBool = False Then
+        BadRecord = BadRecord & strRecord & "##"
+        BadCount = BadCount + 1
+      End If
+    Next
+    If BadRecord <> "" Then
+      MessageBox.Show(BadCount & " Records are not imported, Please,Save them to a file", "Import", MessageBoxButtons.OK, MessageBoxIcon.Error)
+      If SaveBadCCFFileDialog.ShowDialog() = DialogResult.OK Then
+        outFile = New StreamWriter(BadFilePath)
+        outFile.Write(BadRecord)
+        outFile.Close()
+      End If
+    End If
+    GetMaxRec()
   End Sub
   Private Sub OpenFileDialog1_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
     txtFileToImport.Text = OpenFileDialog1.FileName
