@@ -19,11 +19,11 @@ Public Module Ccf
     End Function
 
     ''' <summary>
-    ''' Writes the text to a new file and imports it through a new Import CCF window. Bad records
-    ''' are saved beside it, in the file that SaveBadCCFFileDialog names.
+    ''' Writes the text to a file in the Scratch folder and imports it through a new Import CCF
+    ''' window. Bad records are saved beside it, in the file that SaveBadCCFFileDialog names.
     ''' </summary>
     Public Function Import(ByVal ccfText As String) As importCCFtoMARC
-        Dim ccfFile As String = Path.GetTempFileName()
+        Dim ccfFile As String = Path.Combine(DataCsvTests.Scratch, "import.txt")
         File.WriteAllText(ccfFile, ccfText)
         Dim form As New importCCFtoMARC
         form.Show()

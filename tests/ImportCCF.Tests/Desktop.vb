@@ -55,15 +55,22 @@ Public Class Desktop
     End Function
 End Class
 
-''' <summary>Each test starts with no Data.csv and leaves none beside the host.</summary>
+''' <summary>
+''' Each test starts with no Data.csv and an empty Scratch folder for its own files, and leaves
+''' neither behind.
+''' </summary>
 Public MustInherit Class DataCsvTests
     Implements IDisposable
 
+    Public Shared ReadOnly Scratch As String = Path.Combine(Path.GetTempPath(), "ImportCCF.Tests")
+
     Protected Sub New()
-        File.Delete(Desktop.DataCsv)
+        Dispose()
+        Directory.CreateDirectory(Scratch)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         File.Delete(Desktop.DataCsv)
+        If Directory.Exists(Scratch) Then Directory.Delete(Scratch, True)
     End Sub
 End Class

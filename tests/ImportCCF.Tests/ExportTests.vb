@@ -3,8 +3,7 @@ Public Class ExportTests
 
     <Fact>
     Public Sub ExportWritesTheRangeAsIso2709Records()
-        Dim target As String = Path.GetTempFileName()
-        File.Delete(target)
+        Dim target As String = Path.Combine(Scratch, "export.mrc")
         Dim ui As New Desktop
         ui.Run(Sub()
                    Import(Record("022^a2015-03-09", "040^aeng", "200^aA history of bridges^bfrom stone to steel", "400^aLondon^bBrick Press") &
@@ -56,8 +55,7 @@ Public Class ExportTests
         File.WriteAllText(Desktop.DataCsv, "RowNo,RecID,TagSrNo,Tag,Ind,SbFldSrNo,SbFld,FValue" & vbCrLf &
                           "1,1,1 ,000 , ,1 , , 00000cam a2200000ua 4500" & vbCrLf &
                           "2,2,1 ,000 , ,1 , , 00000cam a2200000ua 4500" & vbCrLf)
-        Dim target As String = Path.GetTempFileName()
-        File.Delete(target)
+        Dim target As String = Path.Combine(Scratch, "export.mrc")
         Dim ui As New Desktop
         ui.Run(Sub()
                    Dim form As New frmExport
