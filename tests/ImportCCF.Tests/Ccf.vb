@@ -33,7 +33,7 @@ Public Module Ccf
         Return form
     End Function
 
-    ''' <summary>Imports the records into an empty Data.csv and returns its rows.</summary>
+    ''' <summary>Imports the records and returns the rows of Data.csv.</summary>
     Public Function ImportRows(ByVal ParamArray records() As String) As List(Of String())
         Dim ui As New Desktop
         ui.Run(Sub() Import(String.Concat(records)).Close())

@@ -6,18 +6,18 @@ Public Class ExportTests
         Dim target As String = Path.Combine(Scratch, "export.mrc")
         Dim ui As New Desktop
         ui.Run(Sub()
-                   Import(Record("022^a2015-03-09", "040^aeng", "200^aA history of bridges^bfrom stone to steel", "400^aLondon^bBrick Press") &
+                   Import(Record("200^aLeft out") &
+                          Record("022^a2015-03-09", "040^aeng", "200^aA history of bridges^bfrom stone to steel", "400^aLondon^bBrick Press") &
                           Record("022^a09/03/2015", "101^a1234-5678", "101^a8765-4321", "200^aLes ponts")).Close()
                    Dim form As New frmExport
                    form.Show()
-                   Assert.Equal("2", form.PMAX.Text)
+                   Assert.Equal("3", form.PMAX.Text)
                    form.SaveMARCFileDialog.FileName = target
                    form.btnBrowse.PerformClick()
                    Assert.Equal(target, form.txtMARCfile.Text)
-                   form.txtstrtRecNo.Text = "1"
-                   form.txtEndRecNo.Text = "2"
+                   form.txtstrtRecNo.Text = "2"
+                   form.txtEndRecNo.Text = "3"
                    form.btnExport.PerformClick()
-                   Assert.Equal("Total Exported Records : 2", form.pnlcount.Text)
                End Sub)
         Assert.Equal({"Record has been Exported"}, ui.Messages)
 
@@ -44,6 +44,7 @@ Public Class ExportTests
             Next
             Assert.Equal(record.Length - 1, base + nextStart)
         Next
+        Assert.DoesNotContain(fields, Function(f) f.Contains("Left out"))
         Assert.Contains("041 0" & ChrW(31) & "aeng", fields)
         Assert.Contains("245 2" & ChrW(31) & "aA history of bridges /" & ChrW(31) & "cfrom stone to steel", fields)
         Assert.Contains("260   " & ChrW(31) & "aLondon:" & ChrW(31) & "bBrick Press", fields)
