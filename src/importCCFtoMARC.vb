@@ -254,7 +254,7 @@ Partial Public Class importCCFtoMARC
         ' The data part keeps the "#" that closes the directory, since CCFSplitter reads each
         ' field at its stored start + 1.
         strdirstruct = strRecord.Substring(0, strRecord.IndexOf("#"))
-        strdatastruct = strRecord.Substring(strRecord.IndexOf("#"))
+        strdatastruct = strRecord.Substring(strdirstruct.Length)
         CCFSplitter(strdirstruct, strdatastruct, "#")
       Catch ex As Exception
       End Try

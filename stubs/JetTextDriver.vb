@@ -45,8 +45,9 @@ Namespace Data.OleDb
             If Not query.Success Then Throw New InvalidOperationException("Syntax error in query: " & SelectCommand.CommandText)
             Dim source As DataTable = ReadTextFile(query.Groups("file").Value)
             Dim rows As New List(Of DataRow)
+            Dim between As DataColumn = If(query.Groups("col").Success, SourceColumn(source, query.Groups("col").Value), Nothing)
             For Each row As DataRow In source.Rows
-                If Not query.Groups("col").Success OrElse InRange(row(SourceColumn(source, query.Groups("col").Value)), query.Groups("low").Value, query.Groups("high").Value) Then rows.Add(row)
+                If between Is Nothing OrElse InRange(row(between), query.Groups("low").Value, query.Groups("high").Value) Then rows.Add(row)
             Next
 
             Dim table As DataTable = dataSet.Tables(srcTable)
