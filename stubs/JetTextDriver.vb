@@ -75,7 +75,7 @@ Namespace Data.OleDb
             For Each row As DataRow In rows
                 Dim result As DataRow = table.NewRow()
                 For Each name As String In names
-                    result(name) = row(SourceColumn(source, name))
+                    result(name) = row(name)
                 Next
                 table.Rows.Add(result)
             Next
@@ -102,7 +102,7 @@ Namespace Data.OleDb
         ''' one) is Integer, as the driver guesses it; any other column is text.
         ''' </summary>
         Private Shared Function ReadTextFile(ByVal path As String) As DataTable
-            Dim lines() As String = File.ReadAllLines(path.Trim())
+            Dim lines() As String = File.ReadAllLines(path)
             Dim names() As String = lines(0).Split(","c)
             Dim cells As New List(Of String())
             For i As Integer = 1 To lines.Length - 1
