@@ -17,8 +17,7 @@ Public Class Connection
             Cmd1 = New Data.OleDb.OleDbCommand(Str, con1)
             da1 = New Data.OleDb.OleDbDataAdapter
             da1.SelectCommand = Cmd1
-            ' Fill appends to the shared "test" table in objDataset1, so rows from earlier calls
-            ' remain alongside new ones.
+            objDataset1 = New DataSet
             da1.Fill(objDataset1, "test")
             con1.Close()
             Return objDataset1

@@ -488,6 +488,9 @@ Public Class frmExport
         FolderLocation = Application.StartupPath & "\Data.csv"
         GetMaxRec()
         LongIter = 1
+        prevFileLen = 0
+        strDirStructure = ""
+        sbfldCount = 0
         Export()
     End Sub
 

@@ -21,29 +21,7 @@ Public Class ExportTests
                End Sub)
         Assert.Equal({"Record has been Exported"}, ui.Messages)
 
-        Dim records() As String = File.ReadAllText(target).Split(ChrW(29))
-        Assert.Equal(3, records.Length)
-        Assert.Equal("", records(2))
-        Dim fields As New List(Of String)
-        For Each record As String In records.Take(2)
-            record &= ChrW(29)
-            Assert.Equal(record.Length, CInt(record.Substring(0, 5)))
-            Dim base As Integer = CInt(record.Substring(12, 5))
-            Assert.Equal(record.IndexOf(ChrW(30)) + 1, base)
-            ' The entries cover the data part whole, one field after another.
-            Dim nextStart As Integer = 0
-            For entry As Integer = 24 To base - 2 Step 12
-                Dim length As Integer = CInt(record.Substring(entry + 3, 4))
-                Dim start As Integer = CInt(record.Substring(entry + 7, 5))
-                Assert.Equal(nextStart, start)
-                Dim field As String = record.Substring(base + start, length)
-                Assert.Equal(ChrW(30), field.Last())
-                Assert.Equal(length - 1, field.IndexOf(ChrW(30)))
-                fields.Add(record.Substring(entry, 3) & " " & field.Substring(0, length - 1))
-                nextStart = start + length
-            Next
-            Assert.Equal(record.Length - 1, base + nextStart)
-        Next
+        Dim fields As List(Of String) = ReadRecords(target).SelectMany(Function(r) r).ToList()
         Assert.DoesNotContain(fields, Function(f) f.Contains("Left out"))
         Assert.Contains("041 0" & ChrW(31) & "aeng", fields)
         Assert.Contains("245 2" & ChrW(31) & "aA history of bridges /" & ChrW(31) & "cfrom stone to steel", fields)
@@ -84,4 +62,58 @@ Public Class ExportTests
         Assert.Equal({"Please,Select a File", "Please,Enter Digits Only", "Range is not valid,Ending or Starting No. may be quite large", "Please,Make sure that  Starting No is not greater than Ending No "}, ui.Messages)
         Assert.False(File.Exists(target))
     End Sub
+
+    <Fact>
+    Public Sub SecondExportInTheSameWindowWritesOnlyItsOwnRange()
+        Dim first As String = Path.Combine(Scratch, "first.mrc")
+        Dim second As String = Path.Combine(Scratch, "second.mrc")
+        Dim ui As New Desktop
+        ui.Run(Sub()
+                   Import(Record("200^aOne") & Record("200^aTwo") & Record("200^aThree") & Record("200^aFour")).Close()
+                   Dim form As New frmExport
+                   form.Show()
+                   For Each run As String() In {New String() {first, "1", "2"}, New String() {second, "3", "4"}}
+                       form.SaveMARCFileDialog.FileName = run(0)
+                       form.btnBrowse.PerformClick()
+                       form.txtstrtRecNo.Text = run(1)
+                       form.txtEndRecNo.Text = run(2)
+                       form.btnExport.PerformClick()
+                   Next
+               End Sub)
+        Assert.Equal(Enumerable.Repeat("Record has been Exported", 2), ui.Messages)
+        Dim titles = Function(target As String) ReadRecords(target).Select(Function(r) r.Single(Function(f) f.StartsWith("245")).Split(ChrW(31))(1))
+        Assert.Equal({"aOne /", "aTwo /"}, titles(first))
+        Assert.Equal({"aThree /", "aFour /"}, titles(second))
+    End Sub
+
+    ''' <summary>
+    ''' The records of an ISO 2709 file, each checked whole and given as its fields, "tag data".
+    ''' </summary>
+    Private Shared Function ReadRecords(ByVal target As String) As List(Of List(Of String))
+        Dim records() As String = File.ReadAllText(target).Split(ChrW(29))
+        Assert.Equal("", records.Last())
+        Dim result As New List(Of List(Of String))
+        For Each record As String In records.Take(records.Length - 1)
+            record &= ChrW(29)
+            Assert.Equal(record.Length, CInt(record.Substring(0, 5)))
+            Dim base As Integer = CInt(record.Substring(12, 5))
+            Assert.Equal(record.IndexOf(ChrW(30)) + 1, base)
+            ' The entries cover the data part whole, one field after another.
+            Dim fields As New List(Of String)
+            Dim nextStart As Integer = 0
+            For entry As Integer = 24 To base - 2 Step 12
+                Dim length As Integer = CInt(record.Substring(entry + 3, 4))
+                Dim start As Integer = CInt(record.Substring(entry + 7, 5))
+                Assert.Equal(nextStart, start)
+                Dim field As String = record.Substring(base + start, length)
+                Assert.Equal(ChrW(30), field.Last())
+                Assert.Equal(length - 1, field.IndexOf(ChrW(30)))
+                fields.Add(record.Substring(entry, 3) & " " & field.Substring(0, length - 1))
+                nextStart = start + length
+            Next
+            Assert.Equal(record.Length - 1, base + nextStart)
+            result.Add(fields)
+        Next
+        Return result
+    End Function
 End Class

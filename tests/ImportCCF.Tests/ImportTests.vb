@@ -15,11 +15,15 @@ Public Class ImportTests
                    Assert.Equal("2 Records are imported", form.pnlcount.Text)
                    Assert.Equal("2", form.PMAX.Text)
                    Assert.Equal(bad, File.ReadAllText(form.SaveBadCCFFileDialog.FileName))
+                   ' A second import in the same window goes on from the last RecID.
+                   File.Delete(form.SaveBadCCFFileDialog.FileName)
+                   form.btnImport.PerformClick()
+                   Assert.Equal("4", form.PMAX.Text)
                End Sub)
-        Assert.Equal({"1 Records are not imported, Please,Save them to a file"}, ui.Messages)
+        Assert.Equal(Enumerable.Repeat("1 Records are not imported, Please,Save them to a file", 2), ui.Messages)
 
         Dim rows As List(Of String()) = Desktop.DataRows()
-        Assert.Equal({"1", "2"}, rows.Select(Function(r) r(1)).Distinct())
+        Assert.Equal({"1", "2", "3", "4"}, rows.Select(Function(r) r(1)).Distinct())
         Assert.Equal({"00000cam a2200000ua 4500"}, Values(rows, 1, "000"))
         Assert.StartsWith("150309t1998", Values(rows, 1, "008").Single())
         Assert.Equal({"A history of bridges /"}, Values(rows, 1, "245", "a"))
