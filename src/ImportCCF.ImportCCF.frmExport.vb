@@ -105,7 +105,7 @@ Public Class frmExport
                                     strFvalues = strFvalues & Chr(29)
                                     FinalRecord = strLeaderCode & strDirStructure & Chr(30) & strFvalues
                                     RecordCount += 1
-                                    pnlcount.Text = RecordCount - 1 & " Records are imported"
+                                    pnlcount.Text = RecordCount & " Records are exported"
 
                                     FilePut(1, FinalRecord, , False)
                                     Exit For
@@ -134,7 +134,7 @@ Public Class frmExport
                                     strFvalues = strFvalues & Chr(29)
                                     FinalRecord = strLeaderCode & strDirStructure & Chr(30) & strFvalues
                                     RecordCount += 1
-                                    pnlcount.Text = RecordCount - 1 & " Records are imported"
+                                    pnlcount.Text = RecordCount & " Records are exported"
 
                                     FilePut(1, FinalRecord, , False)
                                     Exit For
@@ -252,7 +252,7 @@ Public Class frmExport
                             strFvalues = strFvalues & Chr(29)
                             FinalRecord = strLeaderCode & strDirStructure & Chr(30) & strFvalues
                             RecordCount += 1
-                            pnlcount.Text = RecordCount - 1 & " Records are imported"
+                            pnlcount.Text = RecordCount & " Records are exported"
 
                             FilePut(1, FinalRecord, , False)
                             'move file pointer according to dir. structure
@@ -280,7 +280,7 @@ Public Class frmExport
 
         Next
         FileClose(1)
-        pnlcount.Text = "Total Exported Records : " & Val(txtEndRecNo.Text)
+        pnlcount.Text = "Total Exported Records : " & RecordCount
         MsgBox("Record has been Exported", MsgBoxStyle.Information, "SOUL 2.0")
         Me.Enabled = True
         RecordCount = 0
@@ -341,9 +341,7 @@ Public Class frmExport
             PartOfLeaderStartAtThirteenth = strLeader.Substring(12, 5)
 
             leader = strSingleRecLen_Char & strLeader.Remove(0, 5)
-            ' Replace changes every occurrence of the old five characters in the leader, not only
-            ' positions 12-16.
-            leadercode = leader.Replace(PartOfLeaderStartAtThirteenth, strLeaderLen)
+            leadercode = leader.Remove(12, 5).Insert(12, strLeaderLen)
             LongIter = LongIter + 1
 
             Return leadercode
@@ -365,13 +363,15 @@ Public Class frmExport
         ElseIf tag.Length = 2 Then
             tag = "0" & tag
         End If
-        ' Pads the length to four digits for values up to 999.
+        ' Pads the length to four digits for values up to 9999.
         If currentTagLen < 10 Then
             TagLen = "000" & (currentTagLen)
         ElseIf currentTagLen < 100 Then
             TagLen = "00" & (currentTagLen)
-        Else
+        ElseIf currentTagLen < 1000 Then
             TagLen = "0" & (currentTagLen)
+        Else
+            TagLen = currentTagLen
         End If
         ' The first entry of a record starts at 00000 without reading strStartingPosOfPrevTag,
         ' which is empty then. Every later call needs it to hold the previous start as digits.
@@ -383,8 +383,10 @@ Public Class frmExport
             prevTagLen = "000" & (previousTagLen + CLng(strStartingPosOfPrevTag))
         ElseIf (previousTagLen + CLng(strStartingPosOfPrevTag)) < 1000 Then
             prevTagLen = "00" & (previousTagLen + CLng(strStartingPosOfPrevTag))
-        Else
+        ElseIf (previousTagLen + CLng(strStartingPosOfPrevTag)) < 10000 Then
             prevTagLen = "0" & (previousTagLen + CLng(strStartingPosOfPrevTag))
+        Else
+            prevTagLen = (previousTagLen + CLng(strStartingPosOfPrevTag))
         End If
         strDir = tag & TagLen & prevTagLen
         strDirStructure = strDirStructure & strDir
@@ -415,8 +417,6 @@ Public Class frmExport
     ''' </summary>
     Private Sub Export()
         BackgroundWorker1.WorkerSupportsCancellation = False
-        txtstrtRecNo.Enabled = False
-        txtEndRecNo.Enabled = False
 
         Dim ExportMaxID_DS As DataSet
         If txtMARCfile.Text = "" Then
@@ -454,8 +454,14 @@ Public Class frmExport
                 Exit Sub
             End If
 
+            txtstrtRecNo.Enabled = False
+            txtEndRecNo.Enabled = False
             recCounter = txtstrtRecNo.Text
             tmrProcRec.Enabled = True
+            ' Binary mode keeps the bytes of an existing file, so it is deleted first. A file left
+            ' open by an export that failed is closed.
+            FileClose(1)
+            System.IO.File.Delete(txtMARCfile.Text)
             FileOpen(1, txtMARCfile.Text, OpenMode.Binary)
             addFvaluesTogather()
         End If

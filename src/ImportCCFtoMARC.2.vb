@@ -16,9 +16,9 @@ Partial Public Class importCCFtoMARC
     Private Function MARCMaker(ByRef CCFTable As DataTable)
         ' Most of these locals start as Nothing and are assigned only on some paths. Examples
         ' are rc240Atl, rc240a1, rc240a4, rc201a2, strSrc100A1, rc480a2 and strSrc740_2. The
-        ' "Is Nothing" tests below depend on that starting state. None of them is reset
-        ' between loop passes or between blocks, so a value set for one occurrence is still
-        ' set when later occurrences are tested.
+        ' "Is Nothing" tests below depend on that starting state. The loops over 240 ^a, 201 ^a
+        ' and 490 ^c set their article flags back to Nothing at each occurrence; the other
+        ' locals are not reset between loop passes or between blocks.
         Dim mrc000, Zdata, mfxfld022, mfxfld0008, a020, strai, SplSfxSrcPth, skdataStr, SubSrcPth, SrStlData, strXml, Rc038a, rcin, rcData, mfxfld18to21, skdata As String
         Dim VrlSbjct, MonBndPbl, cndtn, SrcData, DtaSrcPth, FestData, RpntNbr, IndexData, IndexFlag, SplSrcPth, SubByCma, SubByColn, ValSubAFixed, CtlgSrc, PblctnCntry, SteSrcPth, mrc008 As String
         Dim rc110a, rc100a, rc100c, rc100b, rc101a, rc101b, rc101c, rc120a, rc102a, rc020b, rc020d, rc020l, rc040a, rc400d As String
@@ -99,7 +99,7 @@ Partial Public Class importCCFtoMARC
         SplSfxSrcPth = TagArr(0)
         If (SplSfxSrcPth <> "Tag Not Available") Then
             skdataStr = TagArr(0)
-        ElseIf (SubSrcPth <> "Tag Not Available") Then
+        ElseIf (SplSfxSrcPth <> "Tag Not Available") Then
             SrStlData = TagArr(0)
         Else
             skdataStr = "    "
@@ -217,8 +217,7 @@ Partial Public Class importCCFtoMARC
         End If
 
         ' 008/31 is "1" when the first 500 ^a contains "Index" or "index" and "0" when it
-        ' contains neither. When 500 ^a is absent, IndexFlag is never assigned and contributes
-        ' nothing to the 008 string.
+        ' contains neither or is absent.
         Call GETTagVal(CCFTable, "500", "^a", TagArr)
         IndexData = TagArr(0)
         Dim srch As String = "Index"
@@ -231,6 +230,8 @@ Partial Public Class importCCFtoMARC
             Else
                 IndexFlag = "1"
             End If
+        Else
+            IndexFlag = "0"
         End If
 
         ' 008/32-34 are fixed: a blank, then "|" and "|".
@@ -487,7 +488,7 @@ Partial Public Class importCCFtoMARC
             ArrLength = TagArr.Length
             For ArrayCount = 0 To ArrLength - 1
                 Call GETTagVal(CCFTable, "040", "^a", TagArr)
-                rc040a = TagArr(0)
+                rc040a = TagArr(ArrayCount)
                 Call FillBibRecAry(MarcIdntfr, "041", "0 ", ColNum, "a", rc040a)
                 ColNum = ColNum + 1
                 MarcIdntfr = MarcIdntfr + 1
@@ -845,13 +846,13 @@ Partial Public Class importCCFtoMARC
             ArrLength = TagArr.Length
             For ArrayCount = 0 To ArrLength - 1
                 If (ArrayCount = 0) Then
-                    Call GETTagVal(CCFTable, "310", "^c", TagArr)
+                    Call GETTagVal(CCFTable, "310", "^l", TagArr)
                     rc310l = TagArr(ArrayCount)
                     If (rc310l <> "Tag Not Available") Then
                         Call FillBibRecAry(MarcIdntfr, "110", "0 ", ColNum, "l", TagArr(ArrayCount))
                     End If
                 Else
-                    Call GETTagVal(CCFTable, "310", "^c", TagArr)
+                    Call GETTagVal(CCFTable, "310", "^l", TagArr)
                     rc310l2 = TagArr(ArrayCount)
                     If (rc310l2 <> "Tag Not Available") Then
                         Call FillBibRecAry(MarcIdntfr, "710", "02", ColNum, "l", TagArr(ArrayCount))
@@ -960,6 +961,9 @@ Partial Public Class importCCFtoMARC
         If (rc240a <> "Tag Not Available") Then
             ArrLength = TagArr.Length
             For ArrayCount = 0 To ArrLength - 1
+                rc240Atl = Nothing
+                rc240a1 = Nothing
+                rc240a4 = Nothing
                 If (ArrayCount = 0) Then
                     Call GETTagVal(CCFTable, "240", "^a", TagArr)
                     rc240aData = TagArr(ArrayCount)
@@ -1008,7 +1012,7 @@ Partial Public Class importCCFtoMARC
                                 End If
                             End If
 
-                            If (rc240aData(0) = "A" Or rc240aData(0) = "a") Then
+                            If (rc240aData(0) = "A" Or rc240aData(0) = "a") And (rc240a1 Is Nothing) Then
                                 SubAEngum = True
                                 Call GETTagVal(CCFTable, "240", "^a", TagArr)
                                 rc240Atl = TagArr(ArrayCount)
@@ -1042,10 +1046,10 @@ Partial Public Class importCCFtoMARC
                         End If
 
                         If (rc240aData.Length >= 3) Then
-                            ' The first three characters are compared with the five spellings
+                            ' The first three characters are compared with the six spellings
                             ' listed, each compared exactly. A spelling that is not in this
                             ' list does not match.
-                            If ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "THE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "the") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "THe") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "ThE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "tHE") Then
+                            If ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "THE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "the") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "THe") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "ThE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "tHE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "The") Then
                                 Call GETTagVal(CCFTable, "240", "^a", TagArr)
                                 rc240a4 = TagArr(ArrayCount)
                                 Call FillBibRecAry(MarcIdntfr, "130", "4 ", ColNum, "a", rc240a4)
@@ -1161,7 +1165,7 @@ Partial Public Class importCCFtoMARC
                                 End If
                             End If
 
-                            If (rc240aData(0) = "A" Or rc240aData(0) = "a") Then
+                            If (rc240aData(0) = "A" Or rc240aData(0) = "a") And (rc240a1 Is Nothing) Then
                                 SubAEngum = True
                                 Call GETTagVal(CCFTable, "240", "^a", TagArr)
                                 rc240Atl = TagArr(ArrayCount)
@@ -1195,7 +1199,7 @@ Partial Public Class importCCFtoMARC
                         End If
 
                         If (rc240aData.Length >= 3) Then
-                            If ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "THE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "the") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "THe") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "ThE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "tHE") Then
+                            If ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "THE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "the") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "THe") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "ThE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "tHE") Or ((rc240aData(0) + rc240aData(1) + rc240aData(2)) = "The") Then
                                 Call GETTagVal(CCFTable, "240", "^a", TagArr)
                                 rc240a4 = TagArr(ArrayCount)
                                 Call FillBibRecAry(MarcIdntfr, "730", "42", ColNum, "a", rc240a4)
@@ -1290,6 +1294,9 @@ Partial Public Class importCCFtoMARC
         If (rc201a <> "Tag Not Available") Then
             ArrLength = TagArr.Length
             For ArrayCount = 0 To ArrLength - 1
+                rc201a2 = Nothing
+                rc201a3 = Nothing
+                rc201a4 = Nothing
                 Call GETTagVal(CCFTable, "201", "^a", TagArr)
                 rc201a = TagArr(ArrayCount)
                 If (rc201a.Length >= 1) Then
@@ -1298,7 +1305,7 @@ Partial Public Class importCCFtoMARC
                         Call GETTagVal(CCFTable, "201", "^a", TagArr)
                         rc201a2 = TagArr(ArrayCount)
                     Else
-                        SubAEngum = False
+                        SubAEnum = False
                     End If
 
                     If (SubAEnum = True) Then
@@ -1310,7 +1317,7 @@ Partial Public Class importCCFtoMARC
                             End If
                         End If
                     End If
-                    If (rc201a(0) = "A" Or rc201a(0) = "a") Then
+                    If (rc201a(0) = "A" Or rc201a(0) = "a") And (rc201a3 Is Nothing) Then
                         SubAEngum = True
                         Call GETTagVal(CCFTable, "201", "^a", TagArr)
                         rc201a2 = TagArr(ArrayCount)
@@ -1319,7 +1326,7 @@ Partial Public Class importCCFtoMARC
                 End If
 
                 If (rc201a.Length >= 3) Then
-                    If (rc201a(0) + rc201a(1) + rc201a(2)) = "THE" Or (rc201a(0) + rc201a(1) + rc201a(2)) = "the" Or (rc201a(0) + rc201a(1) + rc201a(2)) = "THe" Or (rc201a(0) + rc201a(1) + rc201a(2)) = "ThE" Or (rc201a(0) + rc201a(1) + rc201a(2)) = "tHE" Then
+                    If (rc201a(0) + rc201a(1) + rc201a(2)) = "THE" Or (rc201a(0) + rc201a(1) + rc201a(2)) = "the" Or (rc201a(0) + rc201a(1) + rc201a(2)) = "THe" Or (rc201a(0) + rc201a(1) + rc201a(2)) = "ThE" Or (rc201a(0) + rc201a(1) + rc201a(2)) = "tHE" Or (rc201a(0) + rc201a(1) + rc201a(2)) = "The" Then
                         Call GETTagVal(CCFTable, "201", "^a", TagArr)
                         rc201a4 = TagArr(ArrayCount)
                         Call FillBibRecAry(MarcIdntfr, "222", " 4", 1, "a", rc201a4)
@@ -1355,9 +1362,8 @@ Partial Public Class importCCFtoMARC
                             SubAEnum = True
                             Call GETTagVal(CCFTable, "240", "^a", TagArr)
                             rc240a9 = TagArr(ArrayCount)
-                            rc240a7 = "Alex Sample"
                         Else
-                            SubAEngum = False
+                            SubAEnum = False
                         End If
 
                         If (SubAEnum = True) Then
@@ -1370,7 +1376,7 @@ Partial Public Class importCCFtoMARC
                             End If
                         End If
 
-                        If (rc240a7(0) = "A" Or rc240a7(0) = "a") Then
+                        If (rc240a7(0) = "A" Or rc240a7(0) = "a") And (rc240a8 Is Nothing) Then
                             SubAEngum = True
                             Call GETTagVal(CCFTable, "240", "^a", TagArr)
                             rc240a9 = TagArr(ArrayCount)
@@ -1379,7 +1385,7 @@ Partial Public Class importCCFtoMARC
                     End If
 
                     If (rc240a7.Length >= 3) Then
-                        If (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "THE" Or (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "the" Or (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "THe" Or (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "ThE" Or (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "tHE" Then
+                        If (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "THE" Or (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "the" Or (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "THe" Or (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "ThE" Or (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "tHE" Or (rc240a7(0) + rc240a7(1) + rc240a7(2)) = "The" Then
                             Call GETTagVal(CCFTable, "240", "^a", TagArr)
                             rc240a10 = TagArr(ArrayCount)
                             Call FillBibRecAry(MarcIdntfr, "240", "04", 1, "a", rc240a10)
@@ -1429,7 +1435,7 @@ Partial Public Class importCCFtoMARC
                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                             strSrc100A2 = TagArr(ArrayCount)
                         Else
-                            SubAEngum = False
+                            SubAEnum = False
                         End If
                         If (SubAEnum = True) Then
                             If (rc200a.Length >= 2) Then
@@ -1443,14 +1449,14 @@ Partial Public Class importCCFtoMARC
                                 End If
                             End If
                         End If
-                        If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                        If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                             SubAEngum = True
                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                             strSrc100A2 = TagArr(0) + " / "
                             Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
                         End If
                         If (rc200a.Length >= 3) Then
-                            If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                            If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                 strSrc100A4 = TagArr(0) + " / "
                                 Call FillBibRecAry(MarcIdntfr, "245", "14", 1, "a", strSrc100A4)
@@ -1465,12 +1471,12 @@ Partial Public Class importCCFtoMARC
 
                     Call GETTagVal(CCFTable, "200", "^b", TagArr)
                     rc200b = TagArr(0) + " = "
-                    If (rc200b <> "Tag Not Available") Then
+                    If (TagArr(0) <> "Tag Not Available") Then
                         Call FillBibRecAry(MarcIdntfr, "245", "  ", ColNum, "c", rc200b)
                     Else
                         Call GETTagVal(CCFTable, "203", "^a", TagArr)
                         rc200b = TagArr(0) + " = "
-                        If (rc200b <> "Tag Not Available") Then
+                        If (TagArr(0) <> "Tag Not Available") Then
                             Call FillBibRecAry(MarcIdntfr, "245", "  ", ColNum, "c", rc200b)
                         End If
                     End If
@@ -1490,7 +1496,7 @@ Partial Public Class importCCFtoMARC
                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                 strSrc100A2 = TagArr(0)
                             Else
-                                SubAEngum = False
+                                SubAEnum = False
                             End If
                             If (SubAEnum = True) Then
                                 If (rc200a.Length >= 2) Then
@@ -1501,14 +1507,14 @@ Partial Public Class importCCFtoMARC
                                     End If
                                 End If
                             End If
-                            If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                            If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                                 SubAEngum = True
                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                 strSrc100A2 = TagArr(0) + " = "
                                 Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
                             End If
                             If (rc200a.Length >= 3) Then
-                                If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                                If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                     Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                     strSrc100A4 = TagArr(0) + " = "
                                     Call FillBibRecAry(MarcIdntfr, "245", "14", 1, "a", strSrc100A4)
@@ -1548,7 +1554,7 @@ Partial Public Class importCCFtoMARC
                                     Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                     strSrc100A2 = TagArr(ArrayCount)
                                 Else
-                                    SubAEngum = False
+                                    SubAEnum = False
                                 End If
                                 If (SubAEnum = True) Then
                                     If (rc200a.Length >= 2) Then
@@ -1559,14 +1565,14 @@ Partial Public Class importCCFtoMARC
                                         End If
                                     End If
                                 End If
-                                If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                                If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                                     SubAEngum = True
                                     Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                     strSrc100A2 = TagArr(0) + " = "
                                     Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
                                 End If
                                 If (rc200a.Length >= 3) Then
-                                    If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                                    If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                         Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                         strSrc100A4 = TagArr(0) + " = "
                                         Call FillBibRecAry(MarcIdntfr, "245", "14", 1, "a", strSrc100A4)
@@ -1590,7 +1596,7 @@ Partial Public Class importCCFtoMARC
                                         Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                         strSrc100A2 = TagArr(0)
                                     Else
-                                        SubAEngum = False
+                                        SubAEnum = False
                                     End If
                                     If (SubAEnum = True) Then
                                         If (rc200a.Length >= 2) Then
@@ -1601,14 +1607,14 @@ Partial Public Class importCCFtoMARC
                                             End If
                                         End If
                                     End If
-                                    If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                                    If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                                         SubAEngum = True
                                         Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                         strSrc100A2 = TagArr(0) + " / "
                                         Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
                                     End If
                                     If (rc200a.Length >= 3) Then
-                                        If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                                        If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                             strSrc100A4 = TagArr(0) + " / "
                                             Call FillBibRecAry(MarcIdntfr, "245", "14", 1, "a", strSrc100A4)
@@ -1640,7 +1646,7 @@ Partial Public Class importCCFtoMARC
                                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                             strSrc100A2 = TagArr(0)
                                         Else
-                                            SubAEngum = False
+                                            SubAEnum = False
                                         End If
                                         If (SubAEnum = True) Then
                                             If (rc200a.Length >= 2) Then
@@ -1651,14 +1657,14 @@ Partial Public Class importCCFtoMARC
                                                 End If
                                             End If
                                         End If
-                                        If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                                        If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                                             SubAEngum = True
                                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                             strSrc100A2 = TagArr(0) + " / "
                                             Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
                                         End If
                                         If (rc200a.Length >= 3) Then
-                                            If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                                            If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                                 strSrc100A4 = TagArr(0) + " / "
                                                 Call FillBibRecAry(MarcIdntfr, "245", "14", 1, "a", strSrc100A4)
@@ -1699,7 +1705,7 @@ Partial Public Class importCCFtoMARC
                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                             strSrc100A2 = TagArr(0)
                         Else
-                            SubAEngum = False
+                            SubAEnum = False
                         End If
                         If (SubAEnum = True) Then
                             If (rc200a.Length >= 2) Then
@@ -1710,14 +1716,14 @@ Partial Public Class importCCFtoMARC
                                 End If
                             End If
                         End If
-                        If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                        If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                             SubAEngum = True
                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                             strSrc100A2 = TagArr(0) + " / "
                             Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
                         End If
                         If (rc200a.Length >= 3) Then
-                            If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                            If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                 strSrc100A4 = TagArr(0) + " / "
                                 Call FillBibRecAry(MarcIdntfr, "245", "04", 1, "a", strSrc100A4)
@@ -1732,12 +1738,12 @@ Partial Public Class importCCFtoMARC
 
                     Call GETTagVal(CCFTable, "200", "^b", TagArr)
                     rc200b = TagArr(0) + " = "
-                    If (rc200b <> "Tag Not Available") Then
+                    If (TagArr(0) <> "Tag Not Available") Then
                         Call FillBibRecAry(MarcIdntfr, "245", "  ", ColNum, "c", rc200b)
                     Else
                         Call GETTagVal(CCFTable, "203", "^a", TagArr)
                         rc200b = TagArr(0) + " = "
-                        If (rc200b <> "Tag Not Available") Then
+                        If (TagArr(0) <> "Tag Not Available") Then
                             Call FillBibRecAry(MarcIdntfr, "245", "  ", ColNum, "c", rc200b)
                         End If
                     End If
@@ -1756,7 +1762,7 @@ Partial Public Class importCCFtoMARC
                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                 strSrc100A2 = TagArr(0)
                             Else
-                                SubAEngum = False
+                                SubAEnum = False
                             End If
                             If (SubAEnum = True) Then
                                 If (rc200a.Length >= 2) Then
@@ -1767,14 +1773,14 @@ Partial Public Class importCCFtoMARC
                                     End If
                                 End If
                             End If
-                            If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                            If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                                 SubAEngum = True
                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                 strSrc100A2 = TagArr(0) + " = "
                                 Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
                             End If
                             If (rc200a.Length >= 3) Then
-                                If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                                If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                     Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                     strSrc100A4 = TagArr(0) + " = "
                                     Call FillBibRecAry(MarcIdntfr, "245", "04", 1, "a", strSrc100A4)
@@ -1810,7 +1816,7 @@ Partial Public Class importCCFtoMARC
                                     Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                     strSrc100A2 = TagArr(0)
                                 Else
-                                    SubAEngum = False
+                                    SubAEnum = False
                                 End If
                                 If (SubAEnum = True) Then
                                     If (rc200a.Length >= 2) Then
@@ -1821,14 +1827,14 @@ Partial Public Class importCCFtoMARC
                                         End If
                                     End If
                                 End If
-                                If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                                If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                                     SubAEngum = True
                                     Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                     strSrc100A2 = TagArr(0) + " = "
                                     Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
                                 End If
                                 If (rc200a.Length >= 3) Then
-                                    If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                                    If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                         Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                         strSrc100A4 = TagArr(0) + " = "
                                         Call FillBibRecAry(MarcIdntfr, "245", "04", 1, "a", strSrc100A4)
@@ -1852,7 +1858,7 @@ Partial Public Class importCCFtoMARC
                                         Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                         strSrc100A2 = TagArr(0)
                                     Else
-                                        SubAEngum = False
+                                        SubAEnum = False
                                     End If
                                     If (SubAEnum = True) Then
                                         If (rc200a.Length >= 2) Then
@@ -1863,14 +1869,14 @@ Partial Public Class importCCFtoMARC
                                             End If
                                         End If
                                     End If
-                                    If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                                    If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                                         SubAEngum = True
                                         Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                         strSrc100A2 = TagArr(0) + " / "
                                         Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
                                     End If
                                     If (rc200a.Length >= 3) Then
-                                        If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                                        If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                             strSrc100A4 = TagArr(0) + " / "
                                             Call FillBibRecAry(MarcIdntfr, "245", "04", 1, "a", strSrc100A4)
@@ -1902,7 +1908,7 @@ Partial Public Class importCCFtoMARC
                                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                             strSrc100A2 = TagArr(0)
                                         Else
-                                            SubAEngum = False
+                                            SubAEnum = False
                                         End If
                                         If (SubAEnum = True) Then
                                             If (rc200a.Length >= 2) Then
@@ -1913,14 +1919,14 @@ Partial Public Class importCCFtoMARC
                                                 End If
                                             End If
                                         End If
-                                        If (rc200a(0) = "A" Or rc200a(0) = "a") Then
+                                        If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
                                             SubAEngum = True
                                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                             strSrc100A2 = TagArr(0) + " / "
                                             Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
                                         End If
                                         If (rc200a.Length >= 3) Then
-                                            If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Then
+                                            If (rc200a(0) + rc200a(1) + rc200a(2)) = "THE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "the" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "THe" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "ThE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "tHE" Or (rc200a(0) + rc200a(1) + rc200a(2)) = "The" Then
                                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                                 strSrc100A4 = TagArr(0) + " / "
                                                 Call FillBibRecAry(MarcIdntfr, "245", "04", 1, "a", strSrc100A4)
@@ -2002,7 +2008,7 @@ Partial Public Class importCCFtoMARC
                 ArrLength = TagArr.Length
                 For ArrayCount = 0 To ArrLength - 1
                     Call GETTagVal(CCFTable, "230", "^a", TagArr)
-                    rc230a = TagArr(0)
+                    rc230a = TagArr(ArrayCount)
                     Call FillBibRecAry(MarcIdntfr, "246", "03", ColNum, "a", rc230a)
                     ColNum = ColNum + 1
                     MarcIdntfr = MarcIdntfr + 1
@@ -2014,7 +2020,7 @@ Partial Public Class importCCFtoMARC
         ' restarting at 1.
         Call GETTagVal(CCFTable, "210", "^a", TagArr)
         rc230a = TagArr(0)
-        If (rc230b <> "Tag Not Available") Then
+        If (rc230a <> "Tag Not Available") Then
             ArrLength = TagArr.Length
             For ArrayCount = 0 To ArrLength - 1
                 Call GETTagVal(CCFTable, "210", "^a", TagArr)
@@ -2158,7 +2164,7 @@ Partial Public Class importCCFtoMARC
             ArrLength = TagArr.Length
             For ArrayCount = 0 To ArrLength - 1
                 Call GETTagVal(CCFTable, "400", "^c", TagArr)
-                rc400c = TagArr(0)
+                rc400c = TagArr(ArrayCount)
                 Call FillBibRecAry(MarcIdntfr, "270", "  ", ColNum, "a", rc400c)
                 ColNum = ColNum + 1
                 MarcIdntfr = MarcIdntfr + 1
@@ -2373,7 +2379,7 @@ Partial Public Class importCCFtoMARC
                         Call GETTagVal(CCFTable, "480", "^a", TagArr)
                         rc480a2 = TagArr(0)
                     Else
-                        SubAEngum = False
+                        SubAEnum = False
                     End If
 
                     If (SubAEnum = True) Then
@@ -2409,7 +2415,7 @@ Partial Public Class importCCFtoMARC
                         End If
                     End If
 
-                    If (rc480a(0) = "A" Or rc480a(0) = "a") Then
+                    If (rc480a(0) = "A" Or rc480a(0) = "a") And (rc480a3 Is Nothing) Then
                         SubAEngum = True
                         Call GETTagVal(CCFTable, "480", "^b", TagArr)
                         rc480b = TagArr(0)
@@ -2440,7 +2446,7 @@ Partial Public Class importCCFtoMARC
                 End If
 
                 If (rc480a.Length >= 3) Then
-                    If ((rc480a(0) + rc480a(1) + rc480a(2)) = "THE") Or ((rc480a(0) + rc480a(1) + rc480a(2)) = "the") Or ((rc480a(0) + rc480a(1) + rc480a(2)) = "THe") Or ((rc480a(0) + rc480a(1) + rc480a(2)) = "ThE") Or ((rc480a(0) + rc480a(1) + rc480a(2)) = "tHE") Then
+                    If ((rc480a(0) + rc480a(1) + rc480a(2)) = "THE") Or ((rc480a(0) + rc480a(1) + rc480a(2)) = "the") Or ((rc480a(0) + rc480a(1) + rc480a(2)) = "THe") Or ((rc480a(0) + rc480a(1) + rc480a(2)) = "ThE") Or ((rc480a(0) + rc480a(1) + rc480a(2)) = "tHE") Or ((rc480a(0) + rc480a(1) + rc480a(2)) = "The") Then
                         Call GETTagVal(CCFTable, "480", "^b", TagArr)
                         rc480b = TagArr(0)
                         If (rc480b <> "Tag Not Available") Then
@@ -2699,6 +2705,9 @@ Partial Public Class importCCFtoMARC
         If (rc490c <> "Tag Not Available") Then
             ArrLength = TagArr.Length
             For ArrayCount = 0 To ArrLength - 1
+                strSrc740_2 = Nothing
+                strSrc740_3 = Nothing
+                strSrc740_4 = Nothing
                 Call GETTagVal(CCFTable, "490", "^c", TagArr)
                 vldtng = TagArr(ArrayCount)
                 If (vldtng.Length >= 1) Then
@@ -2707,7 +2716,7 @@ Partial Public Class importCCFtoMARC
                         Call GETTagVal(CCFTable, "490", "^c", TagArr)
                         strSrc740_2 = TagArr(ArrayCount)
                     Else
-                        SubAEngum = False
+                        SubAEnum = False
                     End If
 
                     If (SubAEnum = True) Then
@@ -2720,7 +2729,7 @@ Partial Public Class importCCFtoMARC
                         End If
                     End If
 
-                    If (vldtng(0) = "A" Or vldtng(0) = "a") Then
+                    If (vldtng(0) = "A" Or vldtng(0) = "a") And (strSrc740_3 Is Nothing) Then
                         SubAEngum = True
                         Call GETTagVal(CCFTable, "490", "^c", TagArr)
                         strSrc740_2 = TagArr(ArrayCount)
@@ -2729,7 +2738,7 @@ Partial Public Class importCCFtoMARC
                 End If
 
                 If (vldtng.Length >= 3) Then
-                    If ((vldtng(0) + vldtng(1) + vldtng(2)) = "THE") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "the") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "THe") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "ThE") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "tHE") Then
+                    If ((vldtng(0) + vldtng(1) + vldtng(2)) = "THE") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "the") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "THe") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "ThE") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "tHE") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "The") Then
                         Call GETTagVal(CCFTable, "490", "^c", TagArr)
                         strSrc740_4 = TagArr(ArrayCount)
                         Call FillBibRecAry(MarcIdntfr, "740", "4 ", ColNum, "a", strSrc740_4)

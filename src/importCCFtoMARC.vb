@@ -379,9 +379,10 @@ Partial Public Class importCCFtoMARC
       CCFRow = CCFTable.NewRow()
       CCFRow("SrNo") = TSrNo
       CCFRow("Tag") = strTag
+      value = -1
       Try
-        ' A field shorter than two characters throws here and its row is not added. On the first
-        ' pass the loop then ends, since value is still 0.
+        ' A field, or a remainder, shorter than two characters throws here and its row is not
+        ' added. The loop then ends, since value is still -1.
         strSubfield = StrTagRecord.Substring(0, 2)
         CCFRow("Subfield") = strSubfield
         FieldLen = Len(StrTagRecord)
@@ -401,7 +402,7 @@ Partial Public Class importCCFtoMARC
       Catch
         ' Error accessing data in a collection.
       End Try
-    Loop Until value <= 0
+    Loop Until value < 0
   End Function
   Private Function RemoveNewLine(ByVal InString As String)
     Dim NewString As String

@@ -8,7 +8,7 @@ Public Class ExportTests
         ui.Run(Sub()
                    Import(Record("200^aLeft out") &
                           Record("022^a2015-03-09", "040^aeng", "200^aA history of bridges^bfrom stone to steel", "400^aLondon^bBrick Press") &
-                          Record("022^a09/03/2015", "101^a1234-5678", "101^a8765-4321", "200^aLes ponts")).Close()
+                          Record("022^a09/03/2015", "101^a1234-5678", "101^a8765-4321", "200^aLes ponts", "500^a" & New String("x"c, 6000), "500^a" & New String("y"c, 6000), "620^aBridges^c0")).Close()
                    Dim form As New frmExport
                    form.Show()
                    Assert.Equal("3", form.PMAX.Text)
@@ -27,6 +27,9 @@ Public Class ExportTests
         Assert.Contains("245 2" & ChrW(31) & "aA history of bridges /" & ChrW(31) & "cfrom stone to steel", fields)
         Assert.Contains("260   " & ChrW(31) & "aLondon:" & ChrW(31) & "bBrick Press", fields)
         Assert.Equal({"022   " & ChrW(31) & "a1234-5678", "022   " & ChrW(31) & "a8765-4321"}, fields.Where(Function(f) f.StartsWith("022")))
+        ' Fields of 1000 characters and more, and starts past 9999, keep their directory widths.
+        Assert.Equal({"500   " & ChrW(31) & "a" & New String("x"c, 6000) & ".", "500   " & ChrW(31) & "a" & New String("y"c, 6000) & "."}, fields.Where(Function(f) f.StartsWith("500")))
+        Assert.Contains("650 4" & ChrW(31) & "aBridges", fields)
     End Sub
 
     <Fact>
@@ -72,7 +75,9 @@ Public Class ExportTests
                    Import(Record("200^aOne") & Record("200^aTwo") & Record("200^aThree") & Record("200^aFour")).Close()
                    Dim form As New frmExport
                    form.Show()
-                   For Each run As String() In {New String() {first, "1", "2"}, New String() {second, "3", "4"}}
+                   form.SaveMARCFileDialog.OverwritePrompt = False
+                   ' The last run writes one record over the longer first file.
+                   For Each run As String() In {New String() {first, "1", "2"}, New String() {second, "3", "4"}, New String() {first, "2", "2"}}
                        form.SaveMARCFileDialog.FileName = run(0)
                        form.btnBrowse.PerformClick()
                        form.txtstrtRecNo.Text = run(1)
@@ -80,9 +85,9 @@ Public Class ExportTests
                        form.btnExport.PerformClick()
                    Next
                End Sub)
-        Assert.Equal(Enumerable.Repeat("Record has been Exported", 2), ui.Messages)
+        Assert.Equal(Enumerable.Repeat("Record has been Exported", 3), ui.Messages)
         Dim titles = Function(target As String) ReadRecords(target).Select(Function(r) r.Single(Function(f) f.StartsWith("245")).Split(ChrW(31))(1))
-        Assert.Equal({"aOne /", "aTwo /"}, titles(first))
+        Assert.Equal({"aTwo /"}, titles(first))
         Assert.Equal({"aThree /", "aFour /"}, titles(second))
     End Sub
 

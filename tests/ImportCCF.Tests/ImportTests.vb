@@ -67,6 +67,8 @@ Public Class ImportTests
         records.Add(Record("023^a2015-03-09"))
         Dim rows As List(Of String()) = ImportRows(records.ToArray())
         Assert.Equal(Enumerable.Repeat("150309", records.Count), Enumerable.Range(1, records.Count).Select(Function(recId) Values(rows, recId, "008").Single().Substring(0, 6)))
+        ' Without 440 ^a and 500 ^a the dates are blank and 008/31 is "0", so every position stays.
+        Assert.Equal("150309t    |||||||||||       000 ||||| c", Values(rows, 1, "008").Single())
     End Sub
 
     <Fact>
@@ -98,7 +100,43 @@ Public Class ImportTests
 
     <Fact>
     Public Sub RepeatedTagKeepsEachOccurrenceInItsOwnSlot()
-        Dim rows As List(Of String()) = ImportRows(Record("101^a1234-5678", "101^a8765-4321"))
+        Dim rows As List(Of String()) = ImportRows(Record("101^a1234-5678", "101^a8765-4321", "040^aeng", "040^afre", "400^cOne", "400^cTwo", "230^aVariant one", "230^aVariant two", "210^aParallel"))
         Assert.Equal({"1|1|1234-5678", "2|2|8765-4321"}, rows.Where(Function(r) r(3) = "022").Select(Function(r) r(2) & "|" & r(5) & "|" & r(7)))
+        Assert.Equal({"eng", "fre"}, Values(rows, 1, "041", "a"))
+        Assert.Equal({"One", "Two"}, Values(rows, 1, "270", "a"))
+        ' Without 230 ^b each 230 ^a is a 246 "03"; 210 ^a adds a 246 "21".
+        Assert.Equal({"03|Variant one", "03|Variant two", "21|Parallel"}, rows.Where(Function(r) r(3) = "246").Select(Function(r) r(4) & "|" & r(7)))
+    End Sub
+
+    <Fact>
+    Public Sub EverySubfieldOfAFieldReachesItsTarget()
+        Dim rows As List(Of String()) = ImportRows(Record("200^aBridges^", "260^a^b2nd rev.", "310^aUnesco^cSection^lParis"))
+        Assert.Equal({"Bridges /"}, Values(rows, 1, "245", "a"))
+        Assert.Equal({"2nd rev."}, Values(rows, 1, "250", "b"))
+        Assert.Equal({"Section"}, Values(rows, 1, "110", "c"))
+        Assert.Equal({"Paris"}, Values(rows, 1, "110", "l"))
+    End Sub
+
+    <Fact>
+    Public Sub LeadingArticleSetsTheNonfilingIndicatorOfEachTitle()
+        Dim uniform = Function(title As String) "240^a" & title & "^b1^cp^dk^ec^fs"
+        Dim rows As List(Of String()) = ImportRows(
+            Record("200^aAn atlas of bridges", uniform("An atlas"), uniform("The world"), uniform("Maps")),
+            Record("200^aThe bridges", "203^aJohn Smith", "210^aParallel", "210^bOther"),
+            Record("200^aIntroduction", "240^aAtlas", "300^aSmith^bJohn", "203^aJohn Smith", "210^aParallel", "210^bOther"),
+            Record("201^aAn annual", "480^aAn old series", "490^cAn added title", "490^cThe next", "490^cZebra"))
+        Dim entries = Function(recId As Integer, tag As String) rows.Where(Function(r) r(1) = CStr(recId) AndAlso r(3) = tag AndAlso r(6) = "a").Select(Function(r) r(4) & "|" & r(7))
+        Assert.Equal({"3|An atlas"}, entries(1, "130"))
+        Assert.Equal({"42|The world", "02|Maps"}, entries(1, "730"))
+        Assert.Equal({"03|An atlas"}, entries(1, "240"))
+        Assert.Equal({"13|An atlas of bridges /"}, entries(1, "245"))
+        Assert.Equal({"04|The bridges /"}, entries(2, "245"))
+        ' Without 200 ^b the responsibility comes from 203 ^a, with or without a 1XX source.
+        Assert.Equal({"John Smith ="}, Values(rows, 2, "245", "c"))
+        Assert.Equal({"10|Introduction /"}, entries(3, "245"))
+        Assert.Equal({"John Smith ="}, Values(rows, 3, "245", "c"))
+        Assert.Equal({"3|An annual"}, entries(4, "222"))
+        Assert.Equal({"3|An old series"}, entries(4, "440"))
+        Assert.Equal({"3|An added title", "4|The next", "0|Zebra"}, entries(4, "740"))
     End Sub
 End Class
