@@ -712,7 +712,7 @@ Partial Public Class importCCFtoMARC
             Next
         Else
             ' Without 300 ^b, the same ^f rules choose between 100 and 700 for the first 300
-            ' ^a.
+            ' ^a, which is written alone.
             Call GETTagVal(CCFTable, "300", "^a", TagArr)
             rc300a = TagArr(0)
             If (rc300a <> "Tag Not Available") Then
@@ -730,7 +730,7 @@ Partial Public Class importCCFtoMARC
                                         rc300b = TagArr(ArrayCount)
                                         Call GETTagVal(CCFTable, "300", "^a", TagArr)
                                         rc300a = TagArr(ArrayCount)
-                                        rc300ab = rc300a & ", " & rc300b
+                                        rc300ab = rc300a
                                         Call FillBibRecAry(MarcIdntfr, "100", "0 ", ColNum, "a", rc300ab)
                                     End If
                                 End If
@@ -739,7 +739,7 @@ Partial Public Class importCCFtoMARC
                                 rc300b2 = TagArr(ArrayCount)
                                 Call GETTagVal(CCFTable, "300", "^a", TagArr)
                                 rc300a2 = TagArr(ArrayCount)
-                                rc300ab2 = rc300a2 & ", " & rc300b2
+                                rc300ab2 = rc300a2
                                 Call FillBibRecAry(MarcIdntfr, "700", "02", ColNum, "a", rc300ab2)
                                 ColNum = ColNum + 1
                                 MarcIdntfr = MarcIdntfr + 1
@@ -750,7 +750,7 @@ Partial Public Class importCCFtoMARC
                             rc300b = TagArr(ArrayCount)
                             Call GETTagVal(CCFTable, "300", "^a", TagArr)
                             rc300a = TagArr(ArrayCount)
-                            rc300ab = rc300a & ", " & rc300b
+                            rc300ab = rc300a
                             Call FillBibRecAry(MarcIdntfr, "100", "0 ", ColNum, "a", rc300ab)
                         End If
                     Else

@@ -88,7 +88,8 @@ Public Class ImportTests
             Record("300^aSmith^bJohn^fAuthor"),
             Record("300^aSmith^bJohn^feditor"),
             Record("300^aSmith^bJohn"),
-            Record("300^aSmith^bJohn", "300^aDoe^bJane"))
+            Record("300^aSmith^bJohn", "300^aDoe^bJane"),
+            Record("300^aHomer"))
         Assert.Equal({"Smith John"}, Values(rows, 1, "100", "a"))
         Assert.Empty(Values(rows, 1, "700", "a"))
         Assert.Empty(Values(rows, 2, "100", "a").Concat(Values(rows, 2, "700", "a")))
@@ -96,6 +97,7 @@ Public Class ImportTests
         Assert.Equal({"Smith John"}, Values(rows, 3, "700", "a"))
         Assert.Equal({"Smith John"}, Values(rows, 4, "100", "a"))
         Assert.Equal({"Doe Jane"}, Values(rows, 4, "700", "a"))
+        Assert.Equal({"Homer"}, Values(rows, 5, "700", "a"))
     End Sub
 
     <Fact>
