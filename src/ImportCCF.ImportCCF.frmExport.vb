@@ -299,7 +299,6 @@ Public Class frmExport
         Dim strSingleRecLen_Char As String
         Dim strLeaderLen As String
         Dim PartOfLeaderStartFromStart As String
-        Dim PartOfLeaderStartAtThirteenth As String
         Dim leader As String
 
         ''appendin position of zeros on  single record length
@@ -338,7 +337,6 @@ Public Class frmExport
             ''concatinating just to check either jum address and length of collection  is ok
             ''now concaatinate the jum address if fined ok at the start of leader
             PartOfLeaderStartFromStart = strLeader.Substring(0, 5)
-            PartOfLeaderStartAtThirteenth = strLeader.Substring(12, 5)
 
             leader = strSingleRecLen_Char & strLeader.Remove(0, 5)
             leadercode = leader.Remove(12, 5).Insert(12, strLeaderLen)

@@ -726,8 +726,6 @@ Partial Public Class importCCFtoMARC
                             If (rc300f <> "Tag Not Available") Then
                                 If (rc300f.Length >= 6) Then
                                     If ((rc300f(0) = "a" Or rc300f(0) = "A") And (rc300f(1) = "u" Or rc300f(1) = "U") And (rc300f(2) = "t" Or rc300f(2) = "T") And (rc300f(3) = "h" Or rc300f(3) = "H") And (rc300f(4) = "o" Or rc300f(4) = "O") And (rc300f(5) = "r" Or rc300f(5) = "R")) Then
-                                        Call GETTagVal(CCFTable, "300", "^b", TagArr)
-                                        rc300b = TagArr(ArrayCount)
                                         Call GETTagVal(CCFTable, "300", "^a", TagArr)
                                         rc300a = TagArr(ArrayCount)
                                         rc300ab = rc300a
@@ -735,8 +733,6 @@ Partial Public Class importCCFtoMARC
                                     End If
                                 End If
                             Else
-                                Call GETTagVal(CCFTable, "300", "^b", TagArr)
-                                rc300b2 = TagArr(ArrayCount)
                                 Call GETTagVal(CCFTable, "300", "^a", TagArr)
                                 rc300a2 = TagArr(ArrayCount)
                                 rc300ab2 = rc300a2
@@ -746,8 +742,6 @@ Partial Public Class importCCFtoMARC
                             End If
                         Else
                             ArrLength = 1
-                            Call GETTagVal(CCFTable, "300", "^b", TagArr)
-                            rc300b = TagArr(ArrayCount)
                             Call GETTagVal(CCFTable, "300", "^a", TagArr)
                             rc300a = TagArr(ArrayCount)
                             rc300ab = rc300a
