@@ -3,7 +3,7 @@
 ''' one after another as ISO 2709 (MARC) records to the chosen file.
 ''' </summary>
 Public Class frmExport
-    Dim FolderLocation As String
+    Dim DataFilePath As String
     Dim bibliDs As New DataSet
     Dim DBcon As New Connection
     Dim longBibliDsRowIteration As Long
@@ -40,10 +40,10 @@ Public Class frmExport
     ''' </summary>
     Private Function addFvaluesTogather()
         Dim cntr As Integer
-        FolderLocation = Application.StartupPath & "\Data.csv"
+        DataFilePath = Application.StartupPath & "\Data.csv"
         ' BETWEEN makes the range inclusive at both ends. The text box values go straight into the
         ' SQL, so Export checks them as numeric first.
-        Dim strSQL As String = "select RecID,TagSrNo,Tag,Ind,SbFldSrNo,SbFld,FValue FROM " & FolderLocation & " where RecID between " & txtstrtRecNo.Text & " and " & txtEndRecNo.Text & " "
+        Dim strSQL As String = "select RecID,TagSrNo,Tag,Ind,SbFldSrNo,SbFld,FValue FROM " & DataFilePath & " where RecID between " & txtstrtRecNo.Text & " and " & txtEndRecNo.Text & " "
         bibliDs = DBcon.CreateDS(strSQL)
         Dim strLeaderCode As String
 
@@ -353,7 +353,7 @@ Public Class frmExport
     ''' </summary>
     Private Function GetDirectory(ByVal tag As String, ByVal currentTagLen As Long, ByVal previousTagLen As Long)
         Dim TagLen As String
-        Dim prevTagLen As String
+        Dim TagStart As String
         Dim strDir As String
         ' A tag of one or two characters is left-padded with zeros, e.g. 20 becomes 020.
         If tag.Length = 1 Then
@@ -374,21 +374,21 @@ Public Class frmExport
         ' The first entry of a record starts at 00000 without reading strStartingPosOfPrevTag,
         ' which is empty then. Every later call needs it to hold the previous start as digits.
         If previousTagLen = 0 Then
-            prevTagLen = "0000" & previousTagLen
+            TagStart = "0000" & previousTagLen
         ElseIf (previousTagLen + CLng(strStartingPosOfPrevTag)) < 10 Then
-            prevTagLen = "0000" & (previousTagLen + CLng(strStartingPosOfPrevTag))
+            TagStart = "0000" & (previousTagLen + CLng(strStartingPosOfPrevTag))
         ElseIf (previousTagLen + CLng(strStartingPosOfPrevTag)) < 100 Then
-            prevTagLen = "000" & (previousTagLen + CLng(strStartingPosOfPrevTag))
+            TagStart = "000" & (previousTagLen + CLng(strStartingPosOfPrevTag))
         ElseIf (previousTagLen + CLng(strStartingPosOfPrevTag)) < 1000 Then
-            prevTagLen = "00" & (previousTagLen + CLng(strStartingPosOfPrevTag))
+            TagStart = "00" & (previousTagLen + CLng(strStartingPosOfPrevTag))
         ElseIf (previousTagLen + CLng(strStartingPosOfPrevTag)) < 10000 Then
-            prevTagLen = "0" & (previousTagLen + CLng(strStartingPosOfPrevTag))
+            TagStart = "0" & (previousTagLen + CLng(strStartingPosOfPrevTag))
         Else
-            prevTagLen = (previousTagLen + CLng(strStartingPosOfPrevTag))
+            TagStart = (previousTagLen + CLng(strStartingPosOfPrevTag))
         End If
-        strDir = tag & TagLen & prevTagLen
+        strDir = tag & TagLen & TagStart
         strDirStructure = strDirStructure & strDir
-        strStartingPosOfPrevTag = prevTagLen
+        strStartingPosOfPrevTag = TagStart
     End Function
 
     Private Sub SaveMARCFileDialog_FileOk(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SaveMARCFileDialog.FileOk
@@ -410,7 +410,7 @@ Public Class frmExport
 
     ''' <summary>
     ''' Validates the path and range, opens file number 1 in binary mode and runs the export; the
-    ''' file is closed only at the end of addFvaluesTogather. It reads FolderLocation, which
+    ''' file is closed only at the end of addFvaluesTogather. It reads DataFilePath, which
     ''' btnExport_Click sets before calling.
     ''' </summary>
     Private Sub Export()
@@ -423,7 +423,7 @@ Public Class frmExport
         Else
             If IsNumeric(txtstrtRecNo.Text) = True And IsNumeric(txtEndRecNo.Text) = True Then
                 Dim MaxID_DS As New DataSet()
-                MaxID_DS = DBcon.CreateDS("SELECT Max(RecID) FROM " & FolderLocation & "")
+                MaxID_DS = DBcon.CreateDS("SELECT Max(RecID) FROM " & DataFilePath & "")
                 If txtEndRecNo.Text > MaxID_DS.Tables(0).Rows(0).Item(0) Or txtstrtRecNo.Text > MaxID_DS.Tables(0).Rows(0).Item(0) Then
                     MessageBox.Show("Range is not valid,Ending or Starting No. may be quite large", "Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     txtEndRecNo.Text = ""
@@ -470,9 +470,9 @@ Public Class frmExport
     ''' cannot be read.
     ''' </summary>
     Private Sub GetMaxRec()
-        FolderLocation = Application.StartupPath & "\Data.csv"
+        DataFilePath = Application.StartupPath & "\Data.csv"
         Dim ExportMaxID_DS As New DataSet()
-        Dim strSQL As String = "SELECT Max(RecId) FROM " & FolderLocation & ""
+        Dim strSQL As String = "SELECT Max(RecId) FROM " & DataFilePath & ""
         Dim EndRecNo As String
         ExportMaxID_DS = DBcon.CreateDS(strSQL)
 
@@ -489,7 +489,7 @@ Public Class frmExport
     End Sub
 
     Private Sub btnExport_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
-        FolderLocation = Application.StartupPath & "\Data.csv"
+        DataFilePath = Application.StartupPath & "\Data.csv"
         GetMaxRec()
         LongIter = 1
         prevFileLen = 0

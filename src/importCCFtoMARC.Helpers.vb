@@ -484,9 +484,9 @@ Partial Public Class importCCFtoMARC
     ''' the first row shows 0. RecId itself is not changed here.
     ''' </summary>
     Private Sub GetMaxRec()
-        FolderLocation = Application.StartupPath & "\Data.csv"
+        DataFilePath = Application.StartupPath & "\Data.csv"
         Dim dsMaxRecId As New DataSet
-        Dim sqlQry As String = "SELECT Max(RecId) FROM " & FolderLocation & ""
+        Dim sqlQry As String = "SELECT Max(RecId) FROM " & DataFilePath & ""
 
         Dim i As Integer
         Dim MaxRecId As String

@@ -21,7 +21,7 @@ Partial Public Class importCCFtoMARC
   Dim outFile2 As StreamWriter
   Dim Bool As Boolean = False
   Dim ChkBadBool As Boolean = False
-  Dim FolderLocation As String
+  Dim DataFilePath As String
 
   Public Sub New()
     MyBase.New()
@@ -280,19 +280,18 @@ Partial Public Class importCCFtoMARC
     Dim i As Long
     Dim offset As Long
     Dim FieldLen As Long
+    Dim lEntry As String
     Dim lTag As String
-    Dim lpadding As String
     Dim lData As String
-    Dim TempData1 As String
+    Dim DirEntries As String
     Dim DirStrCount As Long
     Dim Strvalue As String
-    Dim Tempnum As Integer
     Dim CCFTable As DataTable
     Dim obColumn As DataColumn
     Dim CCFDS As DataSet
     Dim lintSrNo As Long
     Dim strSubField As String
-    Dim obSrNo As DataColumn
+    Dim obSubField As DataColumn
     Dim obTag As DataColumn
     Dim obvalue As DataColumn
     Dim FieldSeparators() As String
@@ -305,12 +304,12 @@ Partial Public Class importCCFtoMARC
     StrDataStruct = RemoveNewLine(StrDataStruct)
     ' Mid is 1-based, so the first 24 characters are skipped and the directory starts at character
     ' 25.
-    TempData1 = Mid(StrDirStruct, 25, StrDirStruct.Length)
-    TempData1 = Trim(TempData1)
+    DirEntries = Mid(StrDirStruct, 25, StrDirStruct.Length)
+    DirEntries = Trim(DirEntries)
 
     ' Each directory entry is 12 characters. "/" divides as Double and the result is rounded on
     ' assignment, so the directory length should be an exact multiple of 12.
-    DirStrCount = (TempData1.Length / 12)
+    DirStrCount = (DirEntries.Length / 12)
     CCFTable = New DataTable("CCFBibliDetail")
     Try
 
@@ -322,9 +321,9 @@ Partial Public Class importCCFtoMARC
       obTag.DataType = System.Type.GetType("System.String")
       CCFTable.Columns.Add(obTag)
 
-      obSrNo = New DataColumn("SubField")
-      obSrNo.DataType = System.Type.GetType("System.String")
-      CCFTable.Columns.Add(obSrNo)
+      obSubField = New DataColumn("SubField")
+      obSubField.DataType = System.Type.GetType("System.String")
+      CCFTable.Columns.Add(obSubField)
 
       obvalue = New DataColumn("value")
       obvalue.DataType = System.Type.GetType("System.String")
@@ -335,22 +334,20 @@ Partial Public Class importCCFtoMARC
     End Try
 
     CCFDS = New DataSet
-    CCFDS = New DataSet
     CCFDS.Tables.Add(CCFTable)
 
     For i = 0 To DirStrCount - 1
       ' Entry layout: characters 0-2 are the tag, 3-6 the field length, 7-11 the start position in
       ' the data part.
-      lTag = TempData1.Substring(offset, 12)
-      ' SrNo is the zero-based position of the entry in the directory, so all subfield rows of one
-      ' field share it.
-      lintSrNo = Tempnum
-      lpadding = lTag.Substring(0, 3)
+      lEntry = DirEntries.Substring(offset, 12)
+      lTag = lEntry.Substring(0, 3)
       ' Data starts one past the stored start position and is one shorter than the stored length.
       ' For example, entry "200004500012" takes 44 characters from index 13.
-      lData = StrDataStruct.Substring(CLng(lTag.Substring(7, 5)) + 1, CLng(lTag.Substring(3, 4)) - 1)
-      FillCCFTable(CCFTable, lintSrNo, lpadding, strSubField, Strvalue, lData)
-      Tempnum = Tempnum + 1
+      lData = StrDataStruct.Substring(CLng(lEntry.Substring(7, 5)) + 1, CLng(lEntry.Substring(3, 4)) - 1)
+      ' SrNo is the zero-based position of the entry in the directory, so all subfield rows of one
+      ' field share it.
+      FillCCFTable(CCFTable, lintSrNo, lTag, strSubField, Strvalue, lData)
+      lintSrNo = lintSrNo + 1
       offset = offset + 12
     Next
     Call MARCMaker(CCFTable)
