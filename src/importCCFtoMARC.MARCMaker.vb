@@ -19,8 +19,8 @@ Partial Public Class importCCFtoMARC
         ' "Is Nothing" tests below depend on that starting state. The loops over 240 ^a, 201 ^a
         ' and 490 ^c set their article flags back to Nothing at each occurrence; the other
         ' locals are not reset between loop passes or between blocks.
-        Dim mrc000, Zdata, mfxfld022, mfxfld0008, a020, strai, SplSfxSrcPth, skdataStr, SubSrcPth, SrStlData, strXml, Rc038a, rcin, rcData, mfxfld18to21, skdata As String
-        Dim VrlSbjct, MonBndPbl, cndtn, SrcData, DtaSrcPth, FestData, RpntNbr, IndexData, IndexFlag, SplSrcPth, SubByCma, SubByColn, ValSubAFixed, CtlgSrc, PblctnCntry, SteSrcPth, mrc008 As String
+        Dim mrc000, mrc007, mfxfld022, mfxfld0008, a020, mfxfld06, mfxfld440, mfxfld07to10, SubSrcPth, SrStlData, mfxfld11to14, mfxfld15to17, mfxfld460, rcData, mfxfld18to21, IllusCode As String
+        Dim mfxfld22, mfxfld23, mfxfld24to27, mfxfld28, mfxfld29, mfxfld200, mfxfld30, IndexData, IndexFlag, mfxfld32, mfxfld33, mfxfld34, mfxfld040, mfxfld35to37, mfxfld38, mfxfld39, mrc008 As String
         Dim rc110a, rc100a, rc100c, rc100b, rc101a, rc101b, rc101c, rc120a, rc102a, rc020b, rc020d, rc020l, rc040a, rc400d As String
         Dim rc610c, rc610a, rc610d, rc610aa, rc610dd, rc610al, rc610dl, rc600a, rc600d, rc125a, rc610b As String
         Dim rc300b, rc300a, rc300ab, rc300f, rc300b2, rc300a2, rc300ab2 As String
@@ -39,7 +39,6 @@ Partial Public Class importCCFtoMARC
         Dim rc490c, vldtng, strSrc740_2, strSrc740_3, strSrc740_4, strSrc7400_1 As String
         Dim rc480str_srsitmpt, rc480srs, rc020a, rc020a2 As String
         Dim rc610c2, strSrc852c, rc610k, rc610m, rc900p As String
-        Dim SubAEngum As Boolean
         Dim SubAEnum As Boolean
         Dim arrcntrfield, arrcntrfield2 As Integer
         ' ChkBadBool is cleared here and set to True only on the last line of the method. It
@@ -69,13 +68,13 @@ Partial Public Class importCCFtoMARC
         ' 060 ^a decides 007/00. Only the exact value "100" gives "t". Anything else gives a
         ' blank, including an absent tag or "100" with surrounding spaces.
         Call GETTagVal(CCFTable, "060", "^a", TagArr)
-        Zdata = TagArr(0)
-        If Zdata = "100" Then
-            Zdata = "t"
-            Call FillBibRecAry(MarcIdntfr, "007", "  ", ColNum, "", Zdata)
+        mrc007 = TagArr(0)
+        If mrc007 = "100" Then
+            mrc007 = "t"
+            Call FillBibRecAry(MarcIdntfr, "007", "  ", ColNum, "", mrc007)
         Else
-            Zdata = " "
-            Call FillBibRecAry(MarcIdntfr, "007", "  ", ColNum, "", Zdata)
+            mrc007 = " "
+            Call FillBibRecAry(MarcIdntfr, "007", "  ", ColNum, "", mrc007)
         End If
 
         ' Positions 00-05 of the 008 come from 022 ^a, or from 023 ^a when 022 ^a is absent.
@@ -93,30 +92,30 @@ Partial Public Class importCCFtoMARC
         End If
 
         ' 008/06 is always "t". The date fields after it come from 440 ^a.
-        strai = "t"
+        mfxfld06 = "t"
 
         Call GETTagVal(CCFTable, "440", "^a", TagArr)
-        SplSfxSrcPth = TagArr(0)
-        If (SplSfxSrcPth <> "Tag Not Available") Then
-            skdataStr = TagArr(0)
-        ElseIf (SplSfxSrcPth <> "Tag Not Available") Then
+        mfxfld440 = TagArr(0)
+        If (mfxfld440 <> "Tag Not Available") Then
+            mfxfld07to10 = TagArr(0)
+        ElseIf (mfxfld440 <> "Tag Not Available") Then
             SrStlData = TagArr(0)
         Else
-            skdataStr = "    "
+            mfxfld07to10 = "    "
             SrStlData = "    "
         End If
 
-        strXml = "||||"
+        mfxfld11to14 = "||||"
 
         ' 008/15-17 take the first 400 ^d as it stands, or "|||" when it is absent. The value
         ' is neither trimmed nor padded, so only a three-character value keeps the later 008
         ' positions in place.
         Call GETTagVal(CCFTable, "400", "^d", TagArr)
-        Rc038a = TagArr(0)
-        If (Rc038a <> "Tag Not Available") Then
-            Rc038a = TagArr(0)
+        mfxfld15to17 = TagArr(0)
+        If (mfxfld15to17 <> "Tag Not Available") Then
+            mfxfld15to17 = TagArr(0)
         Else
-            Rc038a = "|||"
+            mfxfld15to17 = "|||"
         End If
 
         ' 008/18-21 are built from keywords in the first 460 ^b. The searches are
@@ -124,96 +123,96 @@ Partial Public Class importCCFtoMARC
         ' but "illus." and "stillness" both do. Each keyword found makes its own
         ' GetMfxfld18t21 call, in the order written here.
         Call GETTagVal(CCFTable, "460", "^b", TagArr)
-        rcin = TagArr(0)
+        mfxfld460 = TagArr(0)
 
-        If rcin.IndexOf("ill") <> -1 Then
+        If mfxfld460.IndexOf("ill") <> -1 Then
             rcData = "ill"
             Call GetMfxfld18t21(mfxfld18to21, rcData)
         End If
-        If rcin.IndexOf("map") <> -1 Then
+        If mfxfld460.IndexOf("map") <> -1 Then
             rcData = "map"
             Call GetMfxfld18t21(mfxfld18to21, rcData)
         End If
-        If rcin.IndexOf("chart") <> -1 Then
+        If mfxfld460.IndexOf("chart") <> -1 Then
             rcData = "chart"
             Call GetMfxfld18t21(mfxfld18to21, rcData)
         End If
-        If rcin.IndexOf("plan") <> -1 Then
+        If mfxfld460.IndexOf("plan") <> -1 Then
             rcData = "plan"
             Call GetMfxfld18t21(mfxfld18to21, rcData)
         End If
-        If rcin.IndexOf("plate") <> -1 Then
+        If mfxfld460.IndexOf("plate") <> -1 Then
             rcData = "plate"
             Call GetMfxfld18t21(mfxfld18to21, rcData)
         End If
-        If rcin.IndexOf("music") <> -1 Then
+        If mfxfld460.IndexOf("music") <> -1 Then
             rcData = "music"
             Call GetMfxfld18t21(mfxfld18to21, rcData)
         End If
-        If rcin.IndexOf("facsimile") <> -1 Then
+        If mfxfld460.IndexOf("facsimile") <> -1 Then
             rcData = "facsimile"
             Call GetMfxfld18t21(mfxfld18to21, rcData)
         End If
-        If rcin.IndexOf("table") <> -1 Then
+        If mfxfld460.IndexOf("table") <> -1 Then
             rcData = "table"
             Call GetMfxfld18t21(mfxfld18to21, rcData)
         End If
 
         ' An absent 460 ^b reads as "Tag Not Available". That text contains none of the
         ' keywords, so the "||||" path runs.
-        If rcin.IndexOf("table") = -1 And rcin.IndexOf("facsimile") = -1 And rcin.IndexOf("music") = -1 And rcin.IndexOf("plate") = -1 And rcin.IndexOf("plan") = -1 And rcin.IndexOf("chart") = -1 And rcin.IndexOf("ill") = -1 Then
+        If mfxfld460.IndexOf("table") = -1 And mfxfld460.IndexOf("facsimile") = -1 And mfxfld460.IndexOf("music") = -1 And mfxfld460.IndexOf("plate") = -1 And mfxfld460.IndexOf("plan") = -1 And mfxfld460.IndexOf("chart") = -1 And mfxfld460.IndexOf("ill") = -1 Then
             rcData = "||||"
             Call GetMfxfld18t21(mfxfld18to21, rcData)
         End If
 
         ' The illustration code is forced to exactly four characters. A short value is padded
         ' with "|" and a long one is cut. "ab" becomes "ab||" and "abcdef" becomes "abcd". An
-        ' empty value matches no branch and leaves skdata Nothing, which adds nothing to the
+        ' empty value matches no branch and leaves IllusCode Nothing, which adds nothing to the
         ' 008 string.
         If (mfxfld18to21.Length = 4) Then
-            skdata = mfxfld18to21
+            IllusCode = mfxfld18to21
         ElseIf (mfxfld18to21.Length = 3) Then
-            skdata = mfxfld18to21.Substring(0, 3) + "|"
+            IllusCode = mfxfld18to21.Substring(0, 3) + "|"
         ElseIf (mfxfld18to21.Length = 2) Then
-            skdata = mfxfld18to21.Substring(0, 2) + "||"
+            IllusCode = mfxfld18to21.Substring(0, 2) + "||"
         ElseIf (mfxfld18to21.Length = 1) Then
-            skdata = mfxfld18to21.Substring(0, 1) + "|||"
+            IllusCode = mfxfld18to21.Substring(0, 1) + "|||"
         ElseIf (mfxfld18to21.Length > 4) Then
-            skdata = mfxfld18to21.Substring(0, 4)
+            IllusCode = mfxfld18to21.Substring(0, 4)
         End If
 
         ' 008/22, 23 and 24-27 are always blank.
-        VrlSbjct = " "
-        MonBndPbl = " "
-        cndtn = "    "
+        mfxfld22 = " "
+        mfxfld23 = " "
+        mfxfld24to27 = "    "
 
         ' 008/28 is "0" whenever 310 ^a exists and blank otherwise. Only presence is tested,
         ' not content.
         Call GETTagVal(CCFTable, "310", "^a", TagArr)
-        SrcData = TagArr(0)
-        If (SrcData <> "Tag Not Available") Then
-            SrcData = "0"
+        mfxfld28 = TagArr(0)
+        If (mfxfld28 <> "Tag Not Available") Then
+            mfxfld28 = "0"
         Else
-            SrcData = " "
+            mfxfld28 = " "
         End If
 
         ' 008/29 is "1" when 320 ^a exists and "0" otherwise.
         Call GETTagVal(CCFTable, "320", "^a", TagArr)
-        DtaSrcPth = TagArr(0)
-        If (DtaSrcPth <> "Tag Not Available") Then
-            DtaSrcPth = "1"
+        mfxfld29 = TagArr(0)
+        If (mfxfld29 <> "Tag Not Available") Then
+            mfxfld29 = "1"
         Else
-            DtaSrcPth = "0"
+            mfxfld29 = "0"
         End If
 
         ' 008/30 is "1" when the first 200 ^a contains "Festschrift" or "Felicitation" with
         ' exactly that capitalisation. "festschrift" gives "0".
         Call GETTagVal(CCFTable, "200", "^a", TagArr)
-        FestData = TagArr(0)
-        If FestData.IndexOf("Festschrift") = -1 And FestData.IndexOf("Festschrift") = -1 And FestData.IndexOf("Felicitation") = -1 And FestData.IndexOf("Felicitation") = -1 Then
-            RpntNbr = "0"
+        mfxfld200 = TagArr(0)
+        If mfxfld200.IndexOf("Festschrift") = -1 And mfxfld200.IndexOf("Festschrift") = -1 And mfxfld200.IndexOf("Felicitation") = -1 And mfxfld200.IndexOf("Felicitation") = -1 Then
+            mfxfld30 = "0"
         Else
-            RpntNbr = "1"
+            mfxfld30 = "1"
         End If
 
         ' 008/31 is "1" when the first 500 ^a contains "Index" or "index" and "0" when it
@@ -235,45 +234,45 @@ Partial Public Class importCCFtoMARC
         End If
 
         ' 008/32-34 are fixed: a blank, then "|" and "|".
-        SplSrcPth = " "
-        SubByCma = "|"
-        SubByColn = "|"
+        mfxfld32 = " "
+        mfxfld33 = "|"
+        mfxfld34 = "|"
 
         ' 008/35-37 take the first 040 ^a whole, or "|||" when it is absent. Like 400 ^d, it
         ' has to be three characters to keep 38 and 39 in place.
         Call GETTagVal(CCFTable, "040", "^a", TagArr)
-        ValSubAFixed = TagArr(0)
-        If (ValSubAFixed <> "Tag Not Available") Then
-            CtlgSrc = TagArr(0)
+        mfxfld040 = TagArr(0)
+        If (mfxfld040 <> "Tag Not Available") Then
+            mfxfld35to37 = TagArr(0)
         Else
-            CtlgSrc = "|||"
+            mfxfld35to37 = "|||"
         End If
 
         ' 008/38 is blank and 008/39 is "c".
-        PblctnCntry = " "
-        SteSrcPth = "c"
+        mfxfld38 = " "
+        mfxfld39 = "c"
 
         ' An 8-character 440 ^a fills both date fields, 008/07-14, by itself, so the "||||"
         ' filler is left out. A 440 ^a of any other length is followed by "||||". With
         ' "19982005" the date part is "19982005"; with "1998" it is "1998||||". Only the
         ' length is tested, not whether the characters are digits.
         Call GETTagVal(CCFTable, "440", "^a", TagArr)
-        SplSfxSrcPth = TagArr(0)
-        If (SplSfxSrcPth <> "Tag Not Available") Then
-            If (SplSfxSrcPth.Length = 8) Then
+        mfxfld440 = TagArr(0)
+        If (mfxfld440 <> "Tag Not Available") Then
+            If (mfxfld440.Length = 8) Then
                 ' The order of concatenation is the 008 layout: 00-05, 06, 07-14, 15-17,
                 ' 18-21, 22, 23, 24-27, 28, 29, 30, 31, 32, 33, 34, 35-37, 38, 39. The result
                 ' is 40 characters with every code in place only when each piece has its
                 ' expected width. A piece that is too long, too short or Nothing shifts every
                 ' later position.
-                mrc008 = a020 + strai + skdataStr + Rc038a + skdata + VrlSbjct + MonBndPbl + cndtn + SrcData + DtaSrcPth + RpntNbr + IndexFlag + SplSrcPth + SubByCma + SubByColn + CtlgSrc + PblctnCntry + SteSrcPth
+                mrc008 = a020 + mfxfld06 + mfxfld07to10 + mfxfld15to17 + IllusCode + mfxfld22 + mfxfld23 + mfxfld24to27 + mfxfld28 + mfxfld29 + mfxfld30 + IndexFlag + mfxfld32 + mfxfld33 + mfxfld34 + mfxfld35to37 + mfxfld38 + mfxfld39
                 Call FillBibRecAry(MarcIdntfr, "008", "  ", ColNum, "", mrc008)
             Else
-                mrc008 = a020 + strai + skdataStr + strXml + Rc038a + skdata + VrlSbjct + MonBndPbl + cndtn + SrcData + DtaSrcPth + RpntNbr + IndexFlag + SplSrcPth + SubByCma + SubByColn + CtlgSrc + PblctnCntry + SteSrcPth
+                mrc008 = a020 + mfxfld06 + mfxfld07to10 + mfxfld11to14 + mfxfld15to17 + IllusCode + mfxfld22 + mfxfld23 + mfxfld24to27 + mfxfld28 + mfxfld29 + mfxfld30 + IndexFlag + mfxfld32 + mfxfld33 + mfxfld34 + mfxfld35to37 + mfxfld38 + mfxfld39
                 Call FillBibRecAry(MarcIdntfr, "008", "  ", ColNum, "", mrc008)
             End If
         Else
-            mrc008 = a020 + strai + skdataStr + strXml + Rc038a + skdata + VrlSbjct + MonBndPbl + cndtn + SrcData + DtaSrcPth + RpntNbr + IndexFlag + SplSrcPth + SubByCma + SubByColn + CtlgSrc + PblctnCntry + SteSrcPth
+            mrc008 = a020 + mfxfld06 + mfxfld07to10 + mfxfld11to14 + mfxfld15to17 + IllusCode + mfxfld22 + mfxfld23 + mfxfld24to27 + mfxfld28 + mfxfld29 + mfxfld30 + IndexFlag + mfxfld32 + mfxfld33 + mfxfld34 + mfxfld35to37 + mfxfld38 + mfxfld39
             Call FillBibRecAry(MarcIdntfr, "008", "  ", ColNum, "", mrc008)
         End If
 
@@ -964,14 +963,14 @@ Partial Public Class importCCFtoMARC
                     If (rc240aData <> "Tag Not Available") Then
                         If (rc240aData.Length >= 1) Then
                             If (rc240aData(0) = "A" Or rc240aData(0) = "a") Then
-                                SubAEngum = True
+                                SubAEnum = True
                                 Call GETTagVal(CCFTable, "240", "^a", TagArr)
                                 rc240Atl = TagArr(ArrayCount)
                             Else
-                                SubAEngum = False
+                                SubAEnum = False
                             End If
 
-                            If (SubAEngum = True) Then
+                            If (SubAEnum = True) Then
                                 If (rc240aData.Length >= 2) Then
                                     If (rc240aData(1) = "N" Or rc240aData(1) = "n") Then
                                         Call GETTagVal(CCFTable, "240", "^a", TagArr)
@@ -1007,7 +1006,7 @@ Partial Public Class importCCFtoMARC
                             End If
 
                             If (rc240aData(0) = "A" Or rc240aData(0) = "a") And (rc240a1 Is Nothing) Then
-                                SubAEngum = True
+                                SubAEnum = True
                                 Call GETTagVal(CCFTable, "240", "^a", TagArr)
                                 rc240Atl = TagArr(ArrayCount)
                                 Call FillBibRecAry(MarcIdntfr, "130", "2 ", ColNum, "a", rc240Atl)
@@ -1117,14 +1116,14 @@ Partial Public Class importCCFtoMARC
                     If (rc240aData <> "Tag Not Available") Then
                         If (rc240aData.Length >= 1) Then
                             If (rc240aData(0) = "A" Or rc240aData(0) = "a") Then
-                                SubAEngum = True
+                                SubAEnum = True
                                 Call GETTagVal(CCFTable, "240", "^a", TagArr)
                                 rc240Atl = TagArr(ArrayCount)
                             Else
-                                SubAEngum = False
+                                SubAEnum = False
                             End If
 
-                            If (SubAEngum = True) Then
+                            If (SubAEnum = True) Then
                                 If (rc240aData.Length >= 2) Then
                                     If (rc240aData(1) = "N" Or rc240aData(1) = "n") Then
                                         Call GETTagVal(CCFTable, "240", "^a", TagArr)
@@ -1160,7 +1159,7 @@ Partial Public Class importCCFtoMARC
                             End If
 
                             If (rc240aData(0) = "A" Or rc240aData(0) = "a") And (rc240a1 Is Nothing) Then
-                                SubAEngum = True
+                                SubAEnum = True
                                 Call GETTagVal(CCFTable, "240", "^a", TagArr)
                                 rc240Atl = TagArr(ArrayCount)
                                 Call FillBibRecAry(MarcIdntfr, "730", "22", ColNum, "a", rc240Atl)
@@ -1312,7 +1311,7 @@ Partial Public Class importCCFtoMARC
                         End If
                     End If
                     If (rc201a(0) = "A" Or rc201a(0) = "a") And (rc201a3 Is Nothing) Then
-                        SubAEngum = True
+                        SubAEnum = True
                         Call GETTagVal(CCFTable, "201", "^a", TagArr)
                         rc201a2 = TagArr(ArrayCount)
                         Call FillBibRecAry(MarcIdntfr, "222", " 2", ColNum, "a", rc201a2)
@@ -1371,7 +1370,7 @@ Partial Public Class importCCFtoMARC
                         End If
 
                         If (rc240a7(0) = "A" Or rc240a7(0) = "a") And (rc240a8 Is Nothing) Then
-                            SubAEngum = True
+                            SubAEnum = True
                             Call GETTagVal(CCFTable, "240", "^a", TagArr)
                             rc240a9 = TagArr(ArrayCount)
                             Call FillBibRecAry(MarcIdntfr, "240", "02", ColNum, "a", rc240a9)
@@ -1444,7 +1443,7 @@ Partial Public Class importCCFtoMARC
                             End If
                         End If
                         If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                            SubAEngum = True
+                            SubAEnum = True
                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                             strSrc100A2 = TagArr(0) + " / "
                             Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
@@ -1502,7 +1501,7 @@ Partial Public Class importCCFtoMARC
                                 End If
                             End If
                             If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                                SubAEngum = True
+                                SubAEnum = True
                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                 strSrc100A2 = TagArr(0) + " = "
                                 Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
@@ -1560,7 +1559,7 @@ Partial Public Class importCCFtoMARC
                                     End If
                                 End If
                                 If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                                    SubAEngum = True
+                                    SubAEnum = True
                                     Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                     strSrc100A2 = TagArr(0) + " = "
                                     Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
@@ -1602,7 +1601,7 @@ Partial Public Class importCCFtoMARC
                                         End If
                                     End If
                                     If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                                        SubAEngum = True
+                                        SubAEnum = True
                                         Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                         strSrc100A2 = TagArr(0) + " / "
                                         Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
@@ -1652,7 +1651,7 @@ Partial Public Class importCCFtoMARC
                                             End If
                                         End If
                                         If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                                            SubAEngum = True
+                                            SubAEnum = True
                                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                             strSrc100A2 = TagArr(0) + " / "
                                             Call FillBibRecAry(MarcIdntfr, "245", "12", ColNum, "a", strSrc100A2)
@@ -1711,7 +1710,7 @@ Partial Public Class importCCFtoMARC
                             End If
                         End If
                         If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                            SubAEngum = True
+                            SubAEnum = True
                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                             strSrc100A2 = TagArr(0) + " / "
                             Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
@@ -1768,7 +1767,7 @@ Partial Public Class importCCFtoMARC
                                 End If
                             End If
                             If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                                SubAEngum = True
+                                SubAEnum = True
                                 Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                 strSrc100A2 = TagArr(0) + " = "
                                 Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
@@ -1822,7 +1821,7 @@ Partial Public Class importCCFtoMARC
                                     End If
                                 End If
                                 If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                                    SubAEngum = True
+                                    SubAEnum = True
                                     Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                     strSrc100A2 = TagArr(0) + " = "
                                     Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
@@ -1864,7 +1863,7 @@ Partial Public Class importCCFtoMARC
                                         End If
                                     End If
                                     If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                                        SubAEngum = True
+                                        SubAEnum = True
                                         Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                         strSrc100A2 = TagArr(0) + " / "
                                         Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
@@ -1914,7 +1913,7 @@ Partial Public Class importCCFtoMARC
                                             End If
                                         End If
                                         If (rc200a(0) = "A" Or rc200a(0) = "a") And (strSrc100A1 Is Nothing) Then
-                                            SubAEngum = True
+                                            SubAEnum = True
                                             Call GETTagVal(CCFTable, "200", "^a", TagArr)
                                             strSrc100A2 = TagArr(0) + " / "
                                             Call FillBibRecAry(MarcIdntfr, "245", "02", ColNum, "a", strSrc100A2)
@@ -2410,7 +2409,7 @@ Partial Public Class importCCFtoMARC
                     End If
 
                     If (rc480a(0) = "A" Or rc480a(0) = "a") And (rc480a3 Is Nothing) Then
-                        SubAEngum = True
+                        SubAEnum = True
                         Call GETTagVal(CCFTable, "480", "^b", TagArr)
                         rc480b = TagArr(0)
                         If (rc480b <> "Tag Not Available") Then
@@ -2724,7 +2723,7 @@ Partial Public Class importCCFtoMARC
                     End If
 
                     If (vldtng(0) = "A" Or vldtng(0) = "a") And (strSrc740_3 Is Nothing) Then
-                        SubAEngum = True
+                        SubAEnum = True
                         Call GETTagVal(CCFTable, "490", "^c", TagArr)
                         strSrc740_2 = TagArr(ArrayCount)
                         Call FillBibRecAry(MarcIdntfr, "740", "2 ", ColNum, "a", strSrc740_2)
