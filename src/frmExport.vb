@@ -39,7 +39,6 @@ Public Class frmExport
     ''' cleared after each record is written.
     ''' </summary>
     Private Function addFvaluesTogather()
-        Dim cntr As Integer
         DataFilePath = Application.StartupPath & "\Data.csv"
         ' BETWEEN makes the range inclusive at both ends. The text box values go straight into the
         ' SQL, so Export checks them as numeric first.
@@ -298,7 +297,6 @@ Public Class frmExport
         Dim strSingleRecLen As Long
         Dim strSingleRecLen_Char As String
         Dim strLeaderLen As String
-        Dim PartOfLeaderStartFromStart As String
         Dim leader As String
 
         ''appendin position of zeros on  single record length
@@ -336,8 +334,6 @@ Public Class frmExport
 
             ''concatinating just to check either jum address and length of collection  is ok
             ''now concaatinate the jum address if fined ok at the start of leader
-            PartOfLeaderStartFromStart = strLeader.Substring(0, 5)
-
             leader = strSingleRecLen_Char & strLeader.Remove(0, 5)
             leadercode = leader.Remove(12, 5).Insert(12, strLeaderLen)
             LongIter = LongIter + 1
@@ -416,13 +412,12 @@ Public Class frmExport
     Private Sub Export()
         BackgroundWorker1.WorkerSupportsCancellation = False
 
-        Dim ExportMaxID_DS As DataSet
         If txtMARCfile.Text = "" Then
             MessageBox.Show("Please,Select a File")
             btnBrowse.Focus()
         Else
             If IsNumeric(txtstrtRecNo.Text) = True And IsNumeric(txtEndRecNo.Text) = True Then
-                Dim MaxID_DS As New DataSet()
+                Dim MaxID_DS As DataSet
                 MaxID_DS = DBcon.CreateDS("SELECT Max(RecID) FROM " & DataFilePath & "")
                 If txtEndRecNo.Text > MaxID_DS.Tables(0).Rows(0).Item(0) Or txtstrtRecNo.Text > MaxID_DS.Tables(0).Rows(0).Item(0) Then
                     MessageBox.Show("Range is not valid,Ending or Starting No. may be quite large", "Export", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -471,7 +466,7 @@ Public Class frmExport
     ''' </summary>
     Private Sub GetMaxRec()
         DataFilePath = Application.StartupPath & "\Data.csv"
-        Dim ExportMaxID_DS As New DataSet()
+        Dim ExportMaxID_DS As DataSet
         Dim strSQL As String = "SELECT Max(RecId) FROM " & DataFilePath & ""
         Dim EndRecNo As String
         ExportMaxID_DS = DBcon.CreateDS(strSQL)

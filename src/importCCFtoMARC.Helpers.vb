@@ -54,7 +54,6 @@ Partial Public Class importCCFtoMARC
 
         Dim slashindex As Integer
         Dim slash As String
-        Dim dateValue As String
         ' "Tag Not Available" falls back to today's date.
         If Mfxfld00to05 <> "Tag Not Available" Then
             slashindex = Mfxfld00to05.IndexOf("/")
@@ -408,8 +407,7 @@ Partial Public Class importCCFtoMARC
     ''' </summary>
     Private Function GetMfxfld18t21(ByRef M00818t21 As String, ByVal MFixFld18_21 As String)
         '"||||"
-        Dim tmpMFixFld18_21 As String = MFixFld18_21
-        Select Case tmpMFixFld18_21
+        Select Case MFixFld18_21
             Case "ill"
                 If M00818t21 Is Nothing Then
                     M00818t21 = "a"
@@ -485,10 +483,9 @@ Partial Public Class importCCFtoMARC
     ''' </summary>
     Private Sub GetMaxRec()
         DataFilePath = Application.StartupPath & "\Data.csv"
-        Dim dsMaxRecId As New DataSet
+        Dim dsMaxRecId As DataSet
         Dim sqlQry As String = "SELECT Max(RecId) FROM " & DataFilePath & ""
 
-        Dim i As Integer
         Dim MaxRecId As String
         dsMaxRecId = dbcon.CreateDS(sqlQry)
 

@@ -19,7 +19,7 @@ Partial Public Class importCCFtoMARC
         ' "Is Nothing" tests below depend on that starting state. The loops over 240 ^a, 201 ^a
         ' and 490 ^c set their article flags back to Nothing at each occurrence; the other
         ' locals are not reset between loop passes or between blocks.
-        Dim mrc000, mrc007, mfxfld022, mfxfld0008, a020, mfxfld06, mfxfld440, mfxfld07to10, SubSrcPth, SrStlData, mfxfld11to14, mfxfld15to17, mfxfld460, rcData, mfxfld18to21, IllusCode As String
+        Dim mrc000, mrc007, mfxfld022, mfxfld0008, mfxfld06, mfxfld440, mfxfld07to10, mfxfld11to14, mfxfld15to17, mfxfld460, mfxfld18to21, IllusCode As String
         Dim mfxfld22, mfxfld23, mfxfld24to27, mfxfld28, mfxfld29, mfxfld200, mfxfld30, IndexData, IndexFlag, mfxfld32, mfxfld33, mfxfld34, mfxfld040, mfxfld35to37, mfxfld38, mfxfld39, mrc008 As String
         Dim rc110a, rc100a, rc100c, rc100b, rc101a, rc101b, rc101c, rc120a, rc102a, rc020b, rc020d, rc020l, rc040a, rc400d As String
         Dim rc610c, rc610a, rc610d, rc610aa, rc610dd, rc610al, rc610dl, rc600a, rc600d, rc125a, rc610b As String
@@ -83,12 +83,10 @@ Partial Public Class importCCFtoMARC
         mfxfld022 = TagArr(0)
         If (mfxfld022 <> "Tag Not Available") Then
             Call GetMfxfld00to05(mfxfld022, mfxfld0008)
-            a020 = mfxfld0008
         Else
             Call GETTagVal(CCFTable, "023", "^a", TagArr)
             mfxfld022 = TagArr(0)
             Call GetMfxfld00to05(mfxfld022, mfxfld0008)
-            a020 = mfxfld0008
         End If
 
         ' 008/06 is always "t". The date fields after it come from 440 ^a.
@@ -98,11 +96,8 @@ Partial Public Class importCCFtoMARC
         mfxfld440 = TagArr(0)
         If (mfxfld440 <> "Tag Not Available") Then
             mfxfld07to10 = TagArr(0)
-        ElseIf (mfxfld440 <> "Tag Not Available") Then
-            SrStlData = TagArr(0)
         Else
             mfxfld07to10 = "    "
-            SrStlData = "    "
         End If
 
         mfxfld11to14 = "||||"
@@ -126,43 +121,34 @@ Partial Public Class importCCFtoMARC
         mfxfld460 = TagArr(0)
 
         If mfxfld460.IndexOf("ill") <> -1 Then
-            rcData = "ill"
-            Call GetMfxfld18t21(mfxfld18to21, rcData)
+            Call GetMfxfld18t21(mfxfld18to21, "ill")
         End If
         If mfxfld460.IndexOf("map") <> -1 Then
-            rcData = "map"
-            Call GetMfxfld18t21(mfxfld18to21, rcData)
+            Call GetMfxfld18t21(mfxfld18to21, "map")
         End If
         If mfxfld460.IndexOf("chart") <> -1 Then
-            rcData = "chart"
-            Call GetMfxfld18t21(mfxfld18to21, rcData)
+            Call GetMfxfld18t21(mfxfld18to21, "chart")
         End If
         If mfxfld460.IndexOf("plan") <> -1 Then
-            rcData = "plan"
-            Call GetMfxfld18t21(mfxfld18to21, rcData)
+            Call GetMfxfld18t21(mfxfld18to21, "plan")
         End If
         If mfxfld460.IndexOf("plate") <> -1 Then
-            rcData = "plate"
-            Call GetMfxfld18t21(mfxfld18to21, rcData)
+            Call GetMfxfld18t21(mfxfld18to21, "plate")
         End If
         If mfxfld460.IndexOf("music") <> -1 Then
-            rcData = "music"
-            Call GetMfxfld18t21(mfxfld18to21, rcData)
+            Call GetMfxfld18t21(mfxfld18to21, "music")
         End If
         If mfxfld460.IndexOf("facsimile") <> -1 Then
-            rcData = "facsimile"
-            Call GetMfxfld18t21(mfxfld18to21, rcData)
+            Call GetMfxfld18t21(mfxfld18to21, "facsimile")
         End If
         If mfxfld460.IndexOf("table") <> -1 Then
-            rcData = "table"
-            Call GetMfxfld18t21(mfxfld18to21, rcData)
+            Call GetMfxfld18t21(mfxfld18to21, "table")
         End If
 
         ' An absent 460 ^b reads as "Tag Not Available". That text contains none of the
         ' keywords, so the "||||" path runs.
         If mfxfld460.IndexOf("table") = -1 And mfxfld460.IndexOf("facsimile") = -1 And mfxfld460.IndexOf("music") = -1 And mfxfld460.IndexOf("plate") = -1 And mfxfld460.IndexOf("plan") = -1 And mfxfld460.IndexOf("chart") = -1 And mfxfld460.IndexOf("ill") = -1 Then
-            rcData = "||||"
-            Call GetMfxfld18t21(mfxfld18to21, rcData)
+            Call GetMfxfld18t21(mfxfld18to21, "||||")
         End If
 
         ' The illustration code is forced to exactly four characters. A short value is padded
@@ -265,14 +251,14 @@ Partial Public Class importCCFtoMARC
                 ' is 40 characters with every code in place only when each piece has its
                 ' expected width. A piece that is too long, too short or Nothing shifts every
                 ' later position.
-                mrc008 = a020 + mfxfld06 + mfxfld07to10 + mfxfld15to17 + IllusCode + mfxfld22 + mfxfld23 + mfxfld24to27 + mfxfld28 + mfxfld29 + mfxfld30 + IndexFlag + mfxfld32 + mfxfld33 + mfxfld34 + mfxfld35to37 + mfxfld38 + mfxfld39
+                mrc008 = mfxfld0008 + mfxfld06 + mfxfld07to10 + mfxfld15to17 + IllusCode + mfxfld22 + mfxfld23 + mfxfld24to27 + mfxfld28 + mfxfld29 + mfxfld30 + IndexFlag + mfxfld32 + mfxfld33 + mfxfld34 + mfxfld35to37 + mfxfld38 + mfxfld39
                 Call FillBibRecAry(MarcIdntfr, "008", "  ", ColNum, "", mrc008)
             Else
-                mrc008 = a020 + mfxfld06 + mfxfld07to10 + mfxfld11to14 + mfxfld15to17 + IllusCode + mfxfld22 + mfxfld23 + mfxfld24to27 + mfxfld28 + mfxfld29 + mfxfld30 + IndexFlag + mfxfld32 + mfxfld33 + mfxfld34 + mfxfld35to37 + mfxfld38 + mfxfld39
+                mrc008 = mfxfld0008 + mfxfld06 + mfxfld07to10 + mfxfld11to14 + mfxfld15to17 + IllusCode + mfxfld22 + mfxfld23 + mfxfld24to27 + mfxfld28 + mfxfld29 + mfxfld30 + IndexFlag + mfxfld32 + mfxfld33 + mfxfld34 + mfxfld35to37 + mfxfld38 + mfxfld39
                 Call FillBibRecAry(MarcIdntfr, "008", "  ", ColNum, "", mrc008)
             End If
         Else
-            mrc008 = a020 + mfxfld06 + mfxfld07to10 + mfxfld11to14 + mfxfld15to17 + IllusCode + mfxfld22 + mfxfld23 + mfxfld24to27 + mfxfld28 + mfxfld29 + mfxfld30 + IndexFlag + mfxfld32 + mfxfld33 + mfxfld34 + mfxfld35to37 + mfxfld38 + mfxfld39
+            mrc008 = mfxfld0008 + mfxfld06 + mfxfld07to10 + mfxfld11to14 + mfxfld15to17 + IllusCode + mfxfld22 + mfxfld23 + mfxfld24to27 + mfxfld28 + mfxfld29 + mfxfld30 + IndexFlag + mfxfld32 + mfxfld33 + mfxfld34 + mfxfld35to37 + mfxfld38 + mfxfld39
             Call FillBibRecAry(MarcIdntfr, "008", "  ", ColNum, "", mrc008)
         End If
 

@@ -279,7 +279,6 @@ Partial Public Class importCCFtoMARC
   Private Function CCFSplitter(ByVal StrDirStruct As String, ByVal StrDataStruct As String, ByVal StrFieldSep As String)
     Dim i As Long
     Dim offset As Long
-    Dim FieldLen As Long
     Dim lEntry As String
     Dim lTag As String
     Dim lData As String
@@ -294,10 +293,6 @@ Partial Public Class importCCFtoMARC
     Dim obSubField As DataColumn
     Dim obTag As DataColumn
     Dim obvalue As DataColumn
-    Dim FieldSeparators() As String
-
-    Dim FieldSeparator As Char = "^"
-    ReDim Preserve FieldSeparators(0)
 
     StrDirStruct = Trim(StrDirStruct)
     StrDirStruct = RemoveNewLine(StrDirStruct)
@@ -360,8 +355,6 @@ Partial Public Class importCCFtoMARC
     Dim CCFRow As DataRow
     Dim i As Integer
     Dim value As Integer
-    Dim strvalue1 As String
-    Dim strSubfieldname As String
     Dim FieldStr As String
     Dim RecordStr As String
     Dim FieldLen As Integer
@@ -424,12 +417,10 @@ Partial Public Class importCCFtoMARC
   End Function
   Private Function GETTagVal(ByRef CCFTable As DataTable, ByVal strTag As String, ByVal strSubfield As String, ByRef CCFVal() As String)
     Dim StrTagval(1) As String
-    Dim strtaglocation(1) As String
     Dim i As Integer = 0
     Dim j As Integer
     Dim strSubfield2 As String
     StrTagval(0) = "Tag Not Available"
-    strtaglocation(0) = "Tag Not Available"
 
     Dim arraystart As Integer
     Dim arrayend As Integer
