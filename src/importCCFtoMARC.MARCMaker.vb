@@ -35,10 +35,10 @@ Partial Public Class importCCFtoMARC
         Dim rc480a, rc480a2, rc480a3, rc480a4, rc480A5, rc480b, rc480c, rc480d, rc440r As String
         Dim rc480b2, rc480a6, rc490a2, rc480cd, rc480c2, rc480d2, rc500a As String
         Dim rc510a, rc579, rc538, rc530a, rc530A4, rc460d2, rc530a9 As String
-        Dim rc620c, rcxee, rcxex, rcxey, rcxez, rcxea As String
-        Dim rc490c, vldtng, strSrc740_2, strSrc740_3, strSrc740_4, strSrc7400_1 As String
-        Dim rc480str_srsitmpt, rc480srs, rc020a, rc020a2 As String
-        Dim rc610c2, strSrc852c, rc610k, rc610m, rc900p As String
+        Dim rc620c, rc620a As String
+        Dim rc490c, strSrc740_2, strSrc740_3, strSrc740_4, strSrc7400_1 As String
+        Dim rc480b3, rc020a, rc020a2 As String
+        Dim rc610c2, strSrc852a, rc610k, rc610m, rc900p As String
         Dim SubAEnum As Boolean
         Dim arrcntrfield, arrcntrfield2 As Integer
         ' ChkBadBool is cleared here and set to True only on the last line of the method. It
@@ -2638,23 +2638,23 @@ Partial Public Class importCCFtoMARC
             ArrLength = TagArr.Length
             For ArrayCount = 0 To ArrLength - 1
                 Call GETTagVal(CCFTable, "620", "^c", TagArr)
-                rcxee = TagArr(ArrayCount)
-                If (rcxee = "0") Then
+                rc620c = TagArr(ArrayCount)
+                If (rc620c = "0") Then
                     Call GETTagVal(CCFTable, "620", "^a", TagArr)
-                    rcxex = TagArr(ArrayCount)
-                    Call FillBibRecAry(MarcIdntfr, "650", " 4", ColNum, "a", rcxex)
-                ElseIf (rcxee = "1") Then
+                    rc620a = TagArr(ArrayCount)
+                    Call FillBibRecAry(MarcIdntfr, "650", " 4", ColNum, "a", rc620a)
+                ElseIf (rc620c = "1") Then
                     Call GETTagVal(CCFTable, "620", "^a", TagArr)
-                    rcxey = TagArr(ArrayCount)
-                    Call FillBibRecAry(MarcIdntfr, "651", " 4", ColNum, "a", rcxey)
-                ElseIf (rcxee = "2") Then
+                    rc620a = TagArr(ArrayCount)
+                    Call FillBibRecAry(MarcIdntfr, "651", " 4", ColNum, "a", rc620a)
+                ElseIf (rc620c = "2") Then
                     Call GETTagVal(CCFTable, "620", "^a", TagArr)
-                    rcxez = TagArr(ArrayCount)
-                    Call FillBibRecAry(MarcIdntfr, "648", " 4", ColNum, "a", rcxez)
+                    rc620a = TagArr(ArrayCount)
+                    Call FillBibRecAry(MarcIdntfr, "648", " 4", ColNum, "a", rc620a)
                 Else
                     Call GETTagVal(CCFTable, "620", "^a", TagArr)
-                    rcxea = TagArr(ArrayCount)
-                    Call FillBibRecAry(MarcIdntfr, "653", "0 ", ColNum, "a", rcxea)
+                    rc620a = TagArr(ArrayCount)
+                    Call FillBibRecAry(MarcIdntfr, "653", "0 ", ColNum, "a", rc620a)
                 End If
                 ColNum = ColNum + 1
                 MarcIdntfr = MarcIdntfr + 1
@@ -2662,13 +2662,13 @@ Partial Public Class importCCFtoMARC
         Else
             ' When 620 ^c is absent, every 620 ^a becomes an uncontrolled 653 term.
             Call GETTagVal(CCFTable, "620", "^a", TagArr)
-            rcxea = TagArr(0)
-            If (rcxea <> "Tag Not Available") Then
+            rc620a = TagArr(0)
+            If (rc620a <> "Tag Not Available") Then
                 ArrLength = TagArr.Length
                 For ArrayCount = 0 To ArrLength - 1
                     Call GETTagVal(CCFTable, "620", "^a", TagArr)
-                    rcxea = TagArr(ArrayCount)
-                    Call FillBibRecAry(MarcIdntfr, "653", "0 ", ColNum, "a", rcxea)
+                    rc620a = TagArr(ArrayCount)
+                    Call FillBibRecAry(MarcIdntfr, "653", "0 ", ColNum, "a", rc620a)
                     ColNum = ColNum + 1
                     MarcIdntfr = MarcIdntfr + 1
                 Next
@@ -2688,9 +2688,9 @@ Partial Public Class importCCFtoMARC
                 strSrc740_3 = Nothing
                 strSrc740_4 = Nothing
                 Call GETTagVal(CCFTable, "490", "^c", TagArr)
-                vldtng = TagArr(ArrayCount)
-                If (vldtng.Length >= 1) Then
-                    If (vldtng(0) = "A" Or vldtng(0) = "a") Then
+                rc490c = TagArr(ArrayCount)
+                If (rc490c.Length >= 1) Then
+                    If (rc490c(0) = "A" Or rc490c(0) = "a") Then
                         SubAEnum = True
                         Call GETTagVal(CCFTable, "490", "^c", TagArr)
                         strSrc740_2 = TagArr(ArrayCount)
@@ -2699,8 +2699,8 @@ Partial Public Class importCCFtoMARC
                     End If
 
                     If (SubAEnum = True) Then
-                        If (vldtng.Length >= 2) Then
-                            If (vldtng(1) = "N" Or vldtng(1) = "n") Then
+                        If (rc490c.Length >= 2) Then
+                            If (rc490c(1) = "N" Or rc490c(1) = "n") Then
                                 Call GETTagVal(CCFTable, "490", "^c", TagArr)
                                 strSrc740_3 = TagArr(ArrayCount)
                                 Call FillBibRecAry(14, "740", "3 ", ColNum, "a", strSrc740_3)
@@ -2708,7 +2708,7 @@ Partial Public Class importCCFtoMARC
                         End If
                     End If
 
-                    If (vldtng(0) = "A" Or vldtng(0) = "a") And (strSrc740_3 Is Nothing) Then
+                    If (rc490c(0) = "A" Or rc490c(0) = "a") And (strSrc740_3 Is Nothing) Then
                         SubAEnum = True
                         Call GETTagVal(CCFTable, "490", "^c", TagArr)
                         strSrc740_2 = TagArr(ArrayCount)
@@ -2716,8 +2716,8 @@ Partial Public Class importCCFtoMARC
                     End If
                 End If
 
-                If (vldtng.Length >= 3) Then
-                    If ((vldtng(0) + vldtng(1) + vldtng(2)) = "THE") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "the") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "THe") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "ThE") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "tHE") Or ((vldtng(0) + vldtng(1) + vldtng(2)) = "The") Then
+                If (rc490c.Length >= 3) Then
+                    If ((rc490c(0) + rc490c(1) + rc490c(2)) = "THE") Or ((rc490c(0) + rc490c(1) + rc490c(2)) = "the") Or ((rc490c(0) + rc490c(1) + rc490c(2)) = "THe") Or ((rc490c(0) + rc490c(1) + rc490c(2)) = "ThE") Or ((rc490c(0) + rc490c(1) + rc490c(2)) = "tHE") Or ((rc490c(0) + rc490c(1) + rc490c(2)) = "The") Then
                         Call GETTagVal(CCFTable, "490", "^c", TagArr)
                         strSrc740_4 = TagArr(ArrayCount)
                         Call FillBibRecAry(MarcIdntfr, "740", "4 ", ColNum, "a", strSrc740_4)
@@ -2739,13 +2739,13 @@ Partial Public Class importCCFtoMARC
         MarcIdntfr = 1
         ColNum = 1
         Call GETTagVal(CCFTable, "480", "^b", TagArr)
-        rc480str_srsitmpt = TagArr(0)
-        If (rc480str_srsitmpt <> "Tag Not Available") Then
+        rc480b3 = TagArr(0)
+        If (rc480b3 <> "Tag Not Available") Then
             ArrLength = TagArr.Length
             For ArrayCount = 0 To ArrLength - 1
                 Call GETTagVal(CCFTable, "480", "^b", TagArr)
-                rc480srs = TagArr(ArrayCount)
-                Call FillBibRecAry(MarcIdntfr, "800", "1 ", ColNum, "a", rc480srs)
+                rc480b3 = TagArr(ArrayCount)
+                Call FillBibRecAry(MarcIdntfr, "800", "1 ", ColNum, "a", rc480b3)
                 ColNum = ColNum + 1
                 MarcIdntfr = MarcIdntfr + 1
             Next
@@ -2783,9 +2783,9 @@ Partial Public Class importCCFtoMARC
                 rc610c2 = TagArr(ArrayCount)
                 If (Asc(rc610c2.Chars(0)) = 85) Or (Asc(rc610c2.Chars(0)) = 117) Then
                     Call GETTagVal(CCFTable, "020", "^a", TagArr)
-                    strSrc852c = TagArr(0)
-                    If (strSrc852c <> "Tag Not Available") Then
-                        Call FillBibRecAry(MarcIdntfr, "852", "8 ", ColNum, "a", strSrc852c)
+                    strSrc852a = TagArr(0)
+                    If (strSrc852a <> "Tag Not Available") Then
+                        Call FillBibRecAry(MarcIdntfr, "852", "8 ", ColNum, "a", strSrc852a)
                     End If
                     Call GETTagVal(CCFTable, "610", "^a", TagArr)
                     rc610k = TagArr(ArrayCount)
@@ -2804,9 +2804,9 @@ Partial Public Class importCCFtoMARC
                     End If
                 ElseIf (Asc(rc610c2.Chars(0)) = 68) Or (Asc(rc610c2.Chars(0)) = 100) Then
                     Call GETTagVal(CCFTable, "020", "^a", TagArr)
-                    strSrc852c = TagArr(0)
-                    If (strSrc852c <> "Tag Not Available") Then
-                        Call FillBibRecAry(MarcIdntfr, "852", "1 ", ColNum, "a", strSrc852c)
+                    strSrc852a = TagArr(0)
+                    If (strSrc852a <> "Tag Not Available") Then
+                        Call FillBibRecAry(MarcIdntfr, "852", "1 ", ColNum, "a", strSrc852a)
                     End If
                     Call GETTagVal(CCFTable, "610", "^a", TagArr)
                     rc610k = TagArr(ArrayCount)
@@ -2825,9 +2825,9 @@ Partial Public Class importCCFtoMARC
                     End If
                 ElseIf (Asc(rc610c2.Chars(0)) = 76) Or (Asc(rc610c2.Chars(0)) = 108) Then
                     Call GETTagVal(CCFTable, "020", "^a", TagArr)
-                    strSrc852c = TagArr(0)
-                    If (strSrc852c <> "Tag Not Available") Then
-                        Call FillBibRecAry(MarcIdntfr, "852", "0 ", ColNum, "a", strSrc852c)
+                    strSrc852a = TagArr(0)
+                    If (strSrc852a <> "Tag Not Available") Then
+                        Call FillBibRecAry(MarcIdntfr, "852", "0 ", ColNum, "a", strSrc852a)
                     End If
                     Call GETTagVal(CCFTable, "610", "^a", TagArr)
                     rc610k = TagArr(ArrayCount)
@@ -2846,9 +2846,9 @@ Partial Public Class importCCFtoMARC
                     End If
                 Else
                     Call GETTagVal(CCFTable, "020", "^a", TagArr)
-                    strSrc852c = TagArr(0)
-                    If (strSrc852c <> "Tag Not Available") Then
-                        Call FillBibRecAry(MarcIdntfr, "852", "  ", ColNum, "a", strSrc852c)
+                    strSrc852a = TagArr(0)
+                    If (strSrc852a <> "Tag Not Available") Then
+                        Call FillBibRecAry(MarcIdntfr, "852", "  ", ColNum, "a", strSrc852a)
                     End If
                     Call GETTagVal(CCFTable, "610", "^a", TagArr)
                     rc610k = TagArr(ArrayCount)
